@@ -1,0 +1,5 @@
+Namespace PrecisionClock
+    Public Enum ChipTypeOption
+        Si5326
+    End Enum
+End Namespace
