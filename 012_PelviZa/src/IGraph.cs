@@ -3,9 +3,7 @@ using System.Collections.Generic;
 using System.Windows.Media;
 using System.Windows.Forms;
 
-using SciChart.Charting.Model.DataSeries;
-using SciChart.Charting.Model.ChartSeries;
-using SciChart.Charting.Visuals.Annotations;
+using IxvaVia;
 
 namespace PelviZa
 {

@@ -134,7 +134,7 @@ namespace IxvaVia {
         /// Creates the named curve, or overwrites the points of an existing one with the same
         /// label. IsAxisChange comes back true only when a new curve was created.
         /// </summary>
-        public static LineItem AddCurve(GraphPane gp, string curveName, double[] x, double[] y, ref bool IsAxisChange, bool SortData=true)
+        public static LineItem AddCurve(GraphPane gp, string curveName, double[] x, double[] y, ref bool IsAxisChange, bool SortData=true, bool smoothData=false)
         {
             if(SortData) {
                 Array.Sort(x, y);
@@ -182,6 +182,7 @@ namespace IxvaVia {
                     while (Points.Count < x.Length)
                         Points.Add(x[Points.Count], y[Points.Count]);
             }
+            result.Line.IsSmooth = smoothData;
             return result;
         }
 

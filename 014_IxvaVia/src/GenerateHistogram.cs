@@ -47,7 +47,7 @@ namespace IxvaVia {
                     var row = y[i] - minY;
                     int yIndex = (int)(row * V_PARTITIONS / yRange);
                     for (int j = 0; j < numXPartitions; j++) {
-                            var partition = minXPartition + Xpartition * j;
+                            var partition = Xpartition * j;
                             var xPartition = partition + x[i];
                             if (xPartition > minX && xPartition < maxX) {
                                 var col = xPartition - minX;

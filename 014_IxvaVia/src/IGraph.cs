@@ -1,8 +1,3 @@
-using IxvaVia.Graphs.ScichartGraph;
-using SciChart.Charting.Model.DataSeries;
-using SciChart.Charting.Model.DataSeries.Heatmap2DArrayDataSeries;
-using SciChart.Charting.Visuals;
-using SciChart.Core.Framework;
 using System;
 using System.Collections.Generic;
 using System.Windows.Input;
