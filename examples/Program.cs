@@ -8,6 +8,7 @@ namespace Examples
     {
         static readonly Dictionary<string, Action> Libraries = new Dictionary<string, Action>(StringComparer.OrdinalIgnoreCase)
         {
+            { "eeprom", EepromExample.Run },
         };
 
         static int Main(string[] args)

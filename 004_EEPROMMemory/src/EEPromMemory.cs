@@ -268,9 +268,8 @@ namespace EEPROM_Memory
                     {
                         memoryHighAddress[arrayAddressList[k].Key] = arrayInBytes;
                     }
-                    // The write length is based on the whole array's byte count, not this chunk's,
-                    // so for multi-packet arrays it can be larger than PACKET_SIZE.
-                    isArraySet &= SetCalibration(arrayAddressList[k].Key, memoryHighAddress[arrayAddressList[k].Key], (int)ArrayContent.ContentIndex + arrayBytes.Length);
+                    // The write length is the header plus this chunk's bytes, at most PACKET_SIZE.
+                    isArraySet &= SetCalibration(arrayAddressList[k].Key, memoryHighAddress[arrayAddressList[k].Key], (int)ArrayContent.ContentIndex + splittedLists[k].Count);
                 }
             }
             if (isArraySet == true) UpdateCalibrationDate(); 
@@ -370,9 +369,8 @@ namespace EEPROM_Memory
                     List<byte> varNamesList = new List<byte>();
 
                     // Each slot is one name byte followed by the value bytes, so the stride is
-                    // dataTypeSize + 1. The scan reads every slot position in the packet,
-                    // including unused zero slots.
-                    for (int k = (int)SingleContent.NameStartingAddress; k < PACKET_SIZE; k += dataTypeSize + 1)
+                    // dataTypeSize + 1. Only the used slots are scanned.
+                    for (int k = (int)SingleContent.NameStartingAddress; k < (int)SingleContent.NameStartingAddress + NumberOfVariables * (dataTypeSize + 1); k += dataTypeSize + 1)
                     {
                         varNamesList.Add(variableGroupAddress.Value[k]);
                     }
@@ -463,7 +461,7 @@ namespace EEPROM_Memory
                     {
                         NumberOfVariables = variableGroupAddress.Value[2];
                         List<byte> varNamesList = new List<byte>();
-                        for (int k = (int)SingleContent.NameStartingAddress; k < variableGroupAddress.Value.Length; k += dataTypeSize + 1)
+                        for (int k = (int)SingleContent.NameStartingAddress; k < (int)SingleContent.NameStartingAddress + NumberOfVariables * (dataTypeSize + 1); k += dataTypeSize + 1)
                         {
                             varNamesList.Add(variableGroupAddress.Value[k]);
                         }
@@ -628,6 +626,9 @@ namespace EEPROM_Memory
                         {
                             memoryHighAddress[MainHeaderStartingAddress][k] = MainHeaderPacket[k];
                         }
+                        // As after a file load, the header buffer is the cached header packet, so the
+                        // top address and date written later are saved with the cache.
+                        MainHeaderPacket = memoryHighAddress[MainHeaderStartingAddress];
 
                         EEPromParam param;
                         // The scan starts one packet below the main header, because the header
@@ -704,10 +705,9 @@ namespace EEPROM_Memory
                     // for 3 single variables it gives 3 * 9 + 3 = 30 bytes.
                     int readingBytesCount = (isArrayLoaded == true) ? (int)(numberOfVariablesOrArrayContent * DATE_NBYTES + param.ArrayHeaderSize) :
                         (numberOfVariablesOrArrayContent * (DATE_NBYTES + 1) + param.SingleDataHeaderSize);
-                    // If the worked-out length is more than one packet, the packet is kept with
-                    // only its first header bytes cached instead of being read past its end.
-                    if (readingBytesCount > PACKET_SIZE)
-                        continue;
+                    // A packet of a table longer than one packet holds the whole table's count, so
+                    // the read stops at the packet's end.
+                    readingBytesCount = Math.Min(readingBytesCount, PACKET_SIZE);
 
 
                     //getting remaining packet bytes need to read again because the first features bytes are already got 
@@ -844,7 +844,7 @@ namespace EEPROM_Memory
                 
                 BackupEEPROM(true);
 
-               Dictionary<uint, byte> validation =  compareFilesLineByLine("Temp memory", "Backup EEPROM");
+               Dictionary<uint, byte> validation =  compareFilesLineByLine("Temp Memory", "Backup EEPROM");
                 
                // Byte offsets in the dump are addresses, so the changed offsets are split around
                // 0x10000 to check each test area on its own.
