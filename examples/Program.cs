@@ -9,6 +9,8 @@ namespace Examples
         static readonly Dictionary<string, Action> Libraries = new Dictionary<string, Action>(StringComparer.OrdinalIgnoreCase)
         {
             { "eeprom", EepromExample.Run },
+            { "graph", GraphExample.Run },
+            { "dsp", DspExample.Run },
         };
 
         static int Main(string[] args)

@@ -163,10 +163,11 @@ namespace BELMEVEL
                     maxConvIdx = i;
                 }
             }
-            // The incoming shift is subtracted, so on a repeat call the returned shift is measured
-            // from the already shifted signal. For example, length 100, peak at 30 and shift 0
-            // give 30, and the signal is rotated left by 30 samples.
-            shift = (maxConvIdx + patternLen - shift) % patternLen;
+            // The correlation with the reversed reference peaks one sample before the lag, so the
+            // lag is the peak index plus one. The incoming shift is subtracted, so on a repeat call
+            // the returned shift is measured from the already shifted signal. For example, length
+            // 100, peak at 30 and shift 0 give 31, and the signal is rotated left by 31 samples.
+            shift = (maxConvIdx + 1 + patternLen - shift) % patternLen;
             signalToAlign = signalToAlign.Concat(signalToAlign)
                 .Skip(shift)
                 .Take(patternLen).ToArray();
