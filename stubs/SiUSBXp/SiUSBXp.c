@@ -12,7 +12,7 @@
  *                   first written byte sets the slave's memory pointer, the others are
  *                   stored from it on; then n bytes are read from the pointer on
  *   0x40/41/42:     [op, mask port0..port4] set/clear/toggle -> [0, port0..port4]
- *   0x43 write port [43, port, value, 0] -> [0, port]    0x44 query port [44, port, 0] -> [0, port]
+ *   0x43 write port [43, port, value] -> [0, port]    0x44 query port [44, port, 0] -> [0, port]
  *   0x61 analog mux [61, positive, negative] -> [0]
  *   0x60 voltage    [60] -> [0, high, low] ADC code of input(positive) - input(negative)
  *   0x80 microcode  [80] -> [0, major, minor (two BCD digits)]
