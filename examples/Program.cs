@@ -11,6 +11,7 @@ namespace Examples
             { "eeprom", EepromExample.Run },
             { "graph", GraphExample.Run },
             { "dsp", DspExample.Run },
+            { "logging", LoggingExample.Run },
         };
 
         static int Main(string[] args)

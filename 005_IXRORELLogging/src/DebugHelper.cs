@@ -63,10 +63,14 @@ namespace IXROREL.Logging
             {
                 while (fr.Peek() > 0)
                 {
-                    var str = fr.ReadLine().Trim();
-                    if (str.Length > 0)
+                    // A csv file holds its values on one line, separated by commas.
+                    foreach (var item in fr.ReadLine().Split(csv ? ',' : '\n'))
                     {
-                        yield return (T)Convert.ChangeType(str, typeof(T));
+                        var str = item.Trim();
+                        if (str.Length > 0)
+                        {
+                            yield return (T)Convert.ChangeType(str, typeof(T));
+                        }
                     }
                 }
             }

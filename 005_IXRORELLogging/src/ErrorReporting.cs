@@ -1,6 +1,7 @@
 using ICSharpCode.SharpZipLib.Zip;
 using Microsoft.VisualBasic;
 using System;
+using System.Configuration;
 using System.Net;
 using System.Net.Mail;
 using System.Text;
@@ -27,13 +28,16 @@ namespace IXROREL.Logging
             {
                 try
                 {
+                    // The mail server comes from the program's configuration file (appSettings), with
+                    // these values as defaults.
+                    var settings = ConfigurationManager.AppSettings;
                     var smtp = new SmtpClient
                     {
-                        Host = "smtp.gmail.com",
-                        Port = 587,
-                        EnableSsl = true,
+                        Host = settings["SmtpHost"] ?? "smtp.gmail.com",
+                        Port = int.Parse(settings["SmtpPort"] ?? "587"),
+                        EnableSsl = bool.Parse(settings["SmtpEnableSsl"] ?? "true"),
                         UseDefaultCredentials = false,
-                        Credentials = new NetworkCredential(from, "<smtp-password>")
+                        Credentials = new NetworkCredential(settings["SmtpUserName"] ?? from, settings["SmtpPassword"] ?? "<smtp-password>")
                     };
 
                     // The subject carries only the date, so reports from the same day share a

@@ -50,7 +50,7 @@ namespace IXROREL.Logging
                 // entries per open level. At depth 2 that is more than 200.
                 if (hierarchyDepth <= 0 || count > hierarchyDepth * 100)
                 {
-                    Logger.LogLine(String.Join(Environment.NewLine, hierarchyLogs), false);
+                    Logger.LogLine(String.Join(Environment.NewLine, hierarchyLogs), true);
                     var indent = new String(' ', hierarchyDepth * HIERARCHY_SPACES);
                     var firstIdx = 0;
                     // This finds the first entry indented at least to the current depth. At depth
