@@ -5,18 +5,24 @@ using System.Linq;
 using EEPromMemoryDSO;
 using Xunit;
 
-public class EEPromDSOTests
+public class EEPromDSOTests : IDisposable
 {
     // A 128 KiB EEPROM in memory, handed in through the two delegates as the library's caller does.
     // With Wraps set it reaches only 64 KiB and wraps the higher addresses, as an old firmware does.
     readonly byte[] memory = Enumerable.Repeat((byte)0xFF, 0x20000).ToArray();
     bool Wraps;
+    readonly string folder = Path.Combine(Path.GetTempPath(), "eeprom-tests-" + Guid.NewGuid().ToString("N"));
 
     public EEPromDSOTests()
     {
-        string folder = Path.Combine(Path.GetTempPath(), "eeprom-tests-" + Guid.NewGuid().ToString("N"));
         Directory.CreateDirectory(folder);
         Directory.SetCurrentDirectory(folder);
+    }
+
+    public void Dispose()
+    {
+        Directory.SetCurrentDirectory(Path.GetTempPath());
+        Directory.Delete(folder, true);
     }
 
     bool Read(uint address, ref byte[] values, int size)
