@@ -58,4 +58,33 @@ namespace MCUInterface
 		{
 		}
 	}
+
+	/// <summary>
+	/// An error in the communication with the MCU or in reading a register map file.
+	/// </summary>
+	public class CommunicationException : LoggableException
+	{
+		/// <summary>
+		/// Creates a new communication exception with a special message.
+		/// </summary>
+		/// <param name="message">The message to be saved in the exception</param>
+		public CommunicationException(string message) : base(message)
+		{
+		}
+
+		/// <summary>
+		/// Creates a new communication exception with the error code of the USBXpress driver or of the MCU.
+		/// </summary>
+		/// <param name="errorCode">The USBXpress status or the status byte returned by the MCU</param>
+		/// <param name="message">The message to be saved in the exception</param>
+		public CommunicationException(int errorCode, string message) : base(message)
+		{
+			ErrorCode = errorCode;
+		}
+
+		/// <summary>
+		/// The USBXpress status or the MCU's status byte; 0 when the error has no code.
+		/// </summary>
+		public int ErrorCode { get; private set; }
+	}
 }
