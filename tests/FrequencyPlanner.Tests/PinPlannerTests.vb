@@ -1,0 +1,63 @@
+Imports Xunit
+Imports FrequencyPlanner
+Imports PrecisionClock
+
+Public Class PinPlannerTests
+    Private Const FOSC_MIN As Double = 4850000000.0
+    Private Const FOSC_MAX As Double = 5670000000.0
+
+    <Fact> Public Sub SonetEntriesForAnInputComeFromTheShippedTable()
+        Dim planner As New FrequencyPlanPin(False)
+        Dim fins As ArrayList = planner.GetInputFreqs(FrequencyPlanPin.FrequencyTypeOption.SONET)
+        Assert.True(fins.Contains(19440000L))
+        Dim entries As ArrayList = planner.GetEntries(FrequencyPlanPin.FrequencyTypeOption.SONET, 19440000, False)
+        Assert.NotEmpty(entries)
+        For Each p As FrequencyPlanValuesPin In entries
+            Assert.Equal(19440000L, p.fin)
+            Assert.Equal(CDbl(p.fout) * p.N1_HS * p.N1_LS, p.fin / p.N3 * p.N2_HS * p.N2_LS, 3)
+            Assert.InRange(p.fosc, FOSC_MIN, FOSC_MAX)
+            Assert.Equal(p.fout * p.denominator, p.fin * p.numerator)
+            Assert.Equal("SONET", p.tableName)
+        Next
+    End Sub
+
+    <Fact> Public Sub EveryTypeHasEntriesForBothChipKindsAndWidebandLeavesOutNarrowbandOnes()
+        For Each type As FrequencyPlanPin.FrequencyTypeOption In [Enum].GetValues(GetType(FrequencyPlanPin.FrequencyTypeOption))
+            For Each narrowband As Boolean In {False, True}
+                Dim planner As New FrequencyPlanPin(narrowband)
+                Dim fins As ArrayList = planner.GetInputFreqs(type)
+                Assert.NotEmpty(fins)
+                For Each fin As Long In fins
+                    For Each p As FrequencyPlanValuesPin In planner.GetEntries(type, fin, False)
+                        Assert.True(narrowband Or p.f3 >= 10000000)
+                    Next
+                    If narrowband Then Assert.NotEmpty(planner.GetEntries(type, fin, True))
+                Next
+            Next
+        Next
+        Assert.True(New FrequencyPlanPin(True).GetEntries(FrequencyPlanPin.FrequencyTypeOption.SONETtoDatacom, 155520000, False).Count > _
+                    New FrequencyPlanPin(False).GetEntries(FrequencyPlanPin.FrequencyTypeOption.SONETtoDatacom, 155520000, False).Count)
+    End Sub
+
+    <Fact> Public Sub FrameSyncKeepsOnlySettingsWithAnFsOut()
+        Dim entries As ArrayList = New FrequencyPlanPin(True).GetEntries(FrequencyPlanPin.FrequencyTypeOption.Datacom, 125000000, True)
+        Assert.NotEmpty(entries)
+        For Each p As FrequencyPlanValuesPin In entries
+            Assert.True(p.useFSYNC)
+            Assert.Equal(8000.0, p.fsyncout)
+        Next
+        Assert.True(entries.Count < New FrequencyPlanPin(True).GetEntries(FrequencyPlanPin.FrequencyTypeOption.Datacom, 125000000, False).Count)
+    End Sub
+
+    <Fact> Public Sub Si5316PlanKeepsTheFrequencyAndRefusesOneOutsideTheBands()
+        Dim plan As FrequencyPlanValuesSi5316 = New FrequencyPlanSi5316().FindSolution(622080000)
+        Assert.Equal(622080000L, plan.fout)
+        Assert.Equal("MH", plan.FRQSEL)
+        Assert.Equal(CDbl(plan.fosc), plan.f3 * plan.N2_HS * plan.N2_LS)
+        Assert.Equal(plan.fosc, plan.fout * plan.N1_HS * plan.NC1_LS)
+        Assert.Contains("FRQSEL[1:0]: MH", plan.ToString)
+        Assert.Equal("LL", New FrequencyPlanSi5316().FindSolution(19380000).FRQSEL)
+        Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(30000000))
+        Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(710000001))
+    End Sub
+End Class
