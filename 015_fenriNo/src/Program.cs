@@ -137,7 +137,7 @@ namespace fenriNo
                 } while (userInput == false);
 
                 Console.WriteLine("clock Configuration...");
-                Wrapper.ConfigureApplication(Environment.CurrentDirectory + "./clk", lineRate);
+                Wrapper.ConfigureApplication(Environment.CurrentDirectory + "/clk", lineRate);
                 Wrapper.GenerateClock();
                 Console.WriteLine("Line Rate Configuration...");
                 Wrapper.LineRateConfiguration(lineRate, 1);
