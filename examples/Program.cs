@@ -8,6 +8,7 @@ namespace Examples
     {
         static readonly Dictionary<string, Action> Libraries = new Dictionary<string, Action>(StringComparer.OrdinalIgnoreCase)
         {
+            { "tdr", TdrExample.Run },
             { "eeprom", EepromExample.Run },
             { "graph", GraphExample.Run },
             { "dsp", DspExample.Run },
