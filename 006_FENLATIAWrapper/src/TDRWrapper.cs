@@ -380,6 +380,19 @@ namespace FENLATIA.Wrapper
 
 
         /// <summary>
+        /// Reads one byte of the board's EEPROM: the address goes to the EEPROM address register
+        /// of the given index, then its EEPROM data register is read.
+        /// </summary>
+        public bool ReadValueFromEEPROM(ushort Index, ushort address, ref ushort Data)
+        {
+            lock (ConnectionLockMonitor)
+            {
+                return AccessBoardRegister(_instance, (ushort)Operation.Write, Index, (ushort)E_DVT.EEProm_Adr, ref address)
+                    && AccessBoardRegister(_instance, (ushort)Operation.Read, Index, (ushort)E_DVT.EEProm_Data, ref Data);
+            }
+        }
+
+        /// <summary>
         /// Daughter-card access is a two-step sequence. First the target address is written to
         /// register 32, then the data is moved through register 33 using op. The two steps must
         /// stay in this order. This method does not take the lock, so calls on this wrapper from

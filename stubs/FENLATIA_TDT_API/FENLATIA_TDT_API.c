@@ -224,13 +224,13 @@ static double median(const double *v, int a, int b)
 /* =============================== API* instances =============================== */
 
 enum { R_FW = 0x09, R_MODEL = 0x0C, R_SERIAL = 0x0D, R_TEMP = 0x10, R_BOARD_ID = 0x14, R_OPTIONS = 0x1E,
-       R_DC_ADDR = 32, R_DC_DATA = 33, R_CLOCK_STATUS = 0x108, R_FPGA = 0x120, R_CAL = 0x200 };
+       R_EE_ADDR = 0x0A, R_EE_DATA = 0x0B, R_DC_ADDR = 32, R_DC_DATA = 33, R_CLOCK_STATUS = 0x108, R_FPGA = 0x120, R_CAL = 0x200 };
 
 typedef struct {
     int connected, coherent, demo, dso, clock_set, configured, measured, have_ref, preset_ok;
     char ip[64];
     uint16_t reg[NIDX][NREG];
-    uint16_t dc[65536];
+    uint16_t dc[65536], ee[256];                /* daughter card; board EEPROM, blank 0xFF */
     Model m;
     int chan[NCH], tx_on[NCH], gate0[NCH], gate1[NCH], avg_type, navg, posneg, clock_mode, prbs;
     int taps[NCH][7], presets[16], npresets;
@@ -267,6 +267,7 @@ EXPORT bool8 APIConnect(unsigned char i, const char *ip, int coherent)
     s->reg[0][R_SERIAL] = 0x1000 + i;
     s->reg[0][R_OPTIONS] = 0x0F;                /* TDR, TDT, DSO, BER */
     s->reg[0][R_FPGA] = 0x0203;
+    memset(s->ee, 0xFF, sizeof s->ee);
     for (c = 0; c < NCH; c++) {
         s->reg[0][R_CAL + 2 * c] = 10000 - 37 * c;          /* gain, 1e-4 */
         s->reg[0][R_CAL + 2 * c + 1] = (uint16_t)(3 * c);   /* offset, mV */
@@ -308,6 +309,11 @@ EXPORT bool8 APIAccessBoardRegister(unsigned short i, unsigned short rw, unsigne
     if (!s || index >= NIDX || reg >= NREG || rw > 1) return 0;
     if (reg == R_DC_DATA) {
         if (rw) s->dc[s->reg[0][R_DC_ADDR]] = *data; else *data = s->dc[s->reg[0][R_DC_ADDR]];
+        return 1;
+    }
+    if (reg == R_EE_DATA) {
+        uint16_t *word = &s->ee[s->reg[index][R_EE_ADDR] & 0xFF];
+        if (rw) *word = *data; else *data = *word & 0xFF;
         return 1;
     }
     if (rw) { s->reg[index][reg] = *data; return 1; }
