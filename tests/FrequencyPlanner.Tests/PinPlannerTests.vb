@@ -60,4 +60,31 @@ Public Class PinPlannerTests
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(30000000))
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(710000001))
     End Sub
+
+    <Fact> Public Sub Div34FrequenciesFollowThePlan()
+        Dim pin As FrequencyPlanValuesPin = CType(New FrequencyPlanPin(True).GetEntries(FrequencyPlanPin.FrequencyTypeOption.SONET, 19440000, False)(3), FrequencyPlanValuesPin)
+        Dim d As Div34Values = New Div34(ChipTypeOption.CDCS56804).FindDividers(pin, False)
+        Assert.True(d.Count > 1)
+        Assert.Equal(CDbl(pin.fout), d.GetItem_FrequencyHz(0))
+        For i As Integer = 1 To d.Count - 1
+            Dim divider As Double = pin.fout / d.GetItem_FrequencyHz(i)
+            Assert.Equal(Math.Round(divider), divider)
+            Assert.True(pin.N1_LS * divider Mod 2 = 0)
+            Assert.True(d.GetItem_FrequencyHz(i) < d.GetItem_FrequencyHz(i - 1))
+        Next
+        pin.N1_LS = 1
+        Assert.Equal(d.Count - 1, New Div34(ChipTypeOption.CDCS56804).FindDividers(pin, False).Count)
+        Assert.Equal(0, New Div34(ChipTypeOption.CDCM61004).FindDividers(pin, False).Count)
+    End Sub
+
+    <Fact> Public Sub LockRangeBracketsTheNominalFrequencies()
+        Dim text As String = New LockRange(ChipTypeOption.Si5316).FindRange(New FrequencyPlanSi5316().FindSolution(19440000))
+        Assert.Contains("CKIN1: 19.380000 to 22.280000 MHz", text)
+        Dim m As New FrequencyPlanValuesM
+        m.fin1 = 19440000 : m.fout1 = 155520000 : m.fout2 = 77760000 : m.fosc = 4976640000L
+        text = New LockRange(ChipTypeOption.Si5326).FindRange(1, 2, m)
+        Assert.Contains("CKIN1: 18.9453", text)
+        Assert.Contains("CKOUT2: 75.781250 to", text)
+        Assert.DoesNotContain("CKIN2", text)
+    End Sub
 End Class
