@@ -78,8 +78,11 @@ static void load_regmap(const char *path)
  *   SIUSBXP_NUM_DEVICES 0: no board attached (read at every call; default one board)
  *   SIUSBXP_DUT_REGMAP register map text file loaded into the clock chip's register file
  *   SIUSBXP_SLAVES     extra slave addresses (hex, comma separated) that answer, memory 0
- * The board's CPLD, EEPROM and serial-number device (their slave addresses and contents)
- * belong here as well. */
+ *   SIUSBXP_EVB_TYPE   board type in the EEPROM's byte 0 (PrecisionClockEVB.EEPROM.EVBType: 1 X7A_PLL
+ *                      ... 10 X4A_PLL_EXTENDED; 255 blank, read as not_available); default 2, X7A_LVPECL
+ * The board's I2C devices, as the PrecisionClock and PrecisionClockEVB classes of 008 read them:
+ * the CPLD at 20h (registers driving the clock chip's pins, 008's pinRegMap.txt; register 0 = 01h:
+ * RSTb high), the EEPROM at 50h and the serial-number device at 5Ah (the serial number, 8 bytes). */
 static void board_init(void)
 {
 	const char *s;
@@ -89,6 +92,13 @@ static void board_init(void)
 	load_regmap(env("SIUSBXP_DUT_REGMAP", ""));
 	for (s = env("SIUSBXP_SLAVES", ""); *s; s += strcspn(s, ","), s += *s == ',')
 		board.slaves[strtoul(s, NULL, 16) & 0xFF].present = 1;
+	board.slaves[0x20].present = 1;
+	board.slaves[0x20].mem[0] = 0x01;
+	board.slaves[0x50].present = 1;
+	memset(board.slaves[0x50].mem, 0xFF, sizeof board.slaves[0x50].mem);
+	board.slaves[0x50].mem[0] = (unsigned char)strtoul(env("SIUSBXP_EVB_TYPE", "2"), NULL, 0);
+	board.slaves[0x5A].present = 1;
+	strncpy((char *)board.slaves[0x5A].mem, board.serial, 8);
 	board.micro_major = 1;
 	board.micro_minor = 0x00;
 }
