@@ -2,8 +2,9 @@ Namespace FrequencyPlanner
     ''' <summary>
     ''' Plans a pin-controlled chip from its frequency table (FrequencyTable.xml, shipped in this
     ''' assembly, read through 009's frequencyTable classes). Each FrequencyTypeOption is one table,
-    ''' whose entries carry the tableName of the option; entries marked narrowBandOnly need a
-    ''' narrowband chip.
+    ''' whose entries carry the tableName of the option. The f3 windows of the two chip kinds do not
+    ''' overlap (narrowband 2 kHz to 2 MHz, wideband from 10 MHz), so a narrowband chip takes the
+    ''' entries marked narrowBandOnly and a wideband chip the others.
     ''' </summary>
     Public Class FrequencyPlanPin
         Public Enum FrequencyTypeOption
@@ -57,12 +58,13 @@ Namespace FrequencyPlanner
             For i As Integer = 0 To table.entryCount - 1
                 Dim entry As frequencyTable.entryType = table.GetentryAt(i)
                 If String.Compare(entry.tableName.ToString, type.ToString, True) = 0 And _
-                    (_useNarrowband Or Not entry.narrowBandOnly.BoolValue) Then
+                    entry.narrowBandOnly.BoolValue = _useNarrowband Then
                     Dim plan As New FrequencyPlanValuesPin
                     plan.tableName = entry.tableName.ToString
                     plan.FRQTBL = entry.frqtbl.ToString
                     plan.FRQSEL = entry.frqsel.ToString
                     plan.settingNumber = entry.settingNumber.Value
+                    plan.useNarrowband = _useNarrowband
                     plan.fin = entry.fin.Value
                     plan.fout = entry.fout.Value
                     plan.multiFactor = entry.multiplicationFactor.ToString

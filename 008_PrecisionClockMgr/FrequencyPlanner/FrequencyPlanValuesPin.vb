@@ -17,6 +17,8 @@ Namespace FrequencyPlanner
         Public FRQTBL As String
         Public settingNumber As Integer
         Public useFSYNC As Boolean
+        ''' <summary>True for a setting of the narrowband table (f3 of 2 kHz to 2 MHz).</summary>
+        Public useNarrowband As Boolean
         Public NFS As Long
         Public N1_HS As Integer
         Public N1_LS As Long

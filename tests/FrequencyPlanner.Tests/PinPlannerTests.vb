@@ -29,7 +29,7 @@ Public Class PinPlannerTests
                 Assert.NotEmpty(fins)
                 For Each fin As Long In fins
                     For Each p As FrequencyPlanValuesPin In planner.GetEntries(type, fin, False)
-                        Assert.True(narrowband Or p.f3 >= 10000000)
+                        Assert.True(If(narrowband, p.f3 >= 2000 And p.f3 <= 2000000, p.f3 >= 10000000))
                     Next
                     If narrowband Then Assert.NotEmpty(planner.GetEntries(type, fin, True))
                 Next
@@ -59,6 +59,33 @@ Public Class PinPlannerTests
         Assert.Equal("LL", New FrequencyPlanSi5316().FindSolution(19380000).FRQSEL)
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(30000000))
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() New FrequencyPlanSi5316().FindSolution(710000001))
+    End Sub
+
+    ' Glue programs item Count - 1 and prints from it down: that item is the narrowest bandwidth.
+    Private Shared Sub AssertNarrowestLast(ByVal bw As LoopBandwidthValues, ByVal minHz As Double, ByVal maxHz As Double)
+        Assert.True(bw.Count > 0)
+        For i As Integer = 0 To bw.Count - 1
+            Assert.InRange(bw.Getf3dbItem(i), minHz, maxHz)
+            If i > 0 Then
+                Assert.True(bw.Getf3dbItem(i) < bw.Getf3dbItem(i - 1))
+                Assert.True(bw.GetkItem(i) > bw.GetkItem(i - 1))
+            End If
+        Next
+    End Sub
+
+    <Fact> Public Sub BandwidthsOfEachPlanKindAreOrderedAsGlueUsesThem()
+        Dim si5316 As LoopBandwidthValues = New LoopBandwidth(ChipTypeOption.Si5316).CalculateBandwidths(New FrequencyPlanSi5316().FindSolution(19440000))
+        AssertNarrowestLast(si5316, 60, 8400)
+        Assert.Equal("HH", si5316.GetBwselPinItem(si5316.Count - 1))
+
+        Dim pin As FrequencyPlanValuesPin = CType(New FrequencyPlanPin(False).GetEntries(FrequencyPlanPin.FrequencyTypeOption.SONET, 155520000, False)(0), FrequencyPlanValuesPin)
+        Dim wide As LoopBandwidthValues = New LoopBandwidth(ChipTypeOption.CDCS56403).CalculateBandwidths(pin)
+        AssertNarrowestLast(wide, 30000, 1300000)
+
+        Dim m As New FrequencyPlanValuesM
+        m.f3 = 2000 : m.fosc = 5000000000L : m.useNarrowband = True
+        Dim reg As LoopBandwidthValues = New LoopBandwidth(ChipTypeOption.Si5326).CalculateBandwidths(m)
+        AssertNarrowestLast(reg, 60, 200)
     End Sub
 
     <Fact> Public Sub Div34FrequenciesFollowThePlan()
