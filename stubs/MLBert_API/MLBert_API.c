@@ -3,8 +3,9 @@
  * Mono probes for [DllImport("MLBert_API.dll")]. Only the entry points that fenriNo's program calls.
  * The board: it connects to an address of this machine, reports the board id set in the environment
  * variable MLBERT_BOARD_ID (default 4039), keeps every setting written to it, loads the clock file
- * "<saveConfig>/<line rate>.clk" (address,decimal lines of the Si5326) at line-rate configuration,
- * and computes lock, error counts, BER, bathtub and eye from a dual-Dirac eye model of its settings.
+ * "<saveConfig>/<line rate>.clk" (address,decimal lines of the Si5326 that makes its reference clock
+ * from 156.25 MHz) at line-rate configuration, and computes lock, error counts, BER, bathtub and eye
+ * from a dual-Dirac eye model of its settings.
  * Booleans are returned as 4-byte ints. */
 #include <arpa/inet.h>
 #include <math.h>
@@ -63,7 +64,10 @@ static void makeDirs(char *path)
 static double laneBER(Board *b, Lane *l, double phase, double offset)
 {
     double sigma, dj, x, d, h, amp, y, dv, v, ber;
-    if (l->txPattern != l->rxPattern || l->txInvert != l->rxInvert || b->lineRate <= 0) return 0.5;
+    /* The receiver locks only where the line rate is 16 or 40 times the reference clock (100 ppm). */
+    double m = b->clockOut > 0 ? b->lineRate * 1000 / b->clockOut : 0;
+    if (l->txPattern != l->rxPattern || l->txInvert != l->rxInvert || (fabs(m / 16 - 1) > 1e-4 && fabs(m / 40 - 1) > 1e-4))
+        return 0.5;
     sigma = 0.01 + (l->pmRjOn ? l->pmRj / 200000.0 : 0);
     dj = 0.1 * (l->dfeOn ? 1 - l->dfe / 200.0 : 1) + (l->pmOn && l->pmFreq > 0 ? l->pmSj / 10000.0 : 0);
     x = fmod((phase - PHASES / 2) / PHASES - l->skew / 1000.0, 1.0);
@@ -102,7 +106,10 @@ int APIConnect(unsigned char inst, const char *ip)
         int i;
         memset(&boards[inst], 0, sizeof(Board));
         boards[inst].connected = 1;
-        for (i = 0; i < LANES; i++) boards[inst].lane[i].offset = OFFSETS / 2;
+        for (i = 0; i < LANES; i++) {
+            boards[inst].lane[i].phase = PHASES / 2;
+            boards[inst].lane[i].offset = OFFSETS / 2;
+        }
         copyPath(boards[inst].config, ".");
     }
     return ok;
