@@ -5,8 +5,7 @@ Namespace FrequencyPlanner
     ''' product is a legal NC_LS (1 or even, up to 2^20). Chips without CKOUT3 and CKOUT4 get none.
     ''' </summary>
     Public Class Div34
-        Private Shared ReadOnly DIVIDERS() As Integer = {1, 2, 4, 5, 8, 10, 16, 20, 32}
-        Private Const NC_LS_MAX As Long = 1048576
+        Private Shared ReadOnly DIVIDE_BY() As Integer = {1, 2, 4, 5, 8, 10, 16, 20, 32}
 
         Private _chipType As PrecisionClock.ChipTypeOption
 
@@ -20,10 +19,9 @@ Namespace FrequencyPlanner
             If _chipType <> PrecisionClock.ChipTypeOption.CDCS56403 And _chipType <> PrecisionClock.ChipTypeOption.CDCS56804 Then
                 Return values
             End If
-            For i As Integer = 0 To DIVIDERS.Length - 1
-                Dim divider As Integer = DIVIDERS(If(ascending, DIVIDERS.Length - 1 - i, i))
-                Dim ls As Long = plan.N1_LS * divider
-                If (ls = 1 Or ls Mod 2 = 0) And ls <= NC_LS_MAX Then
+            For i As Integer = 0 To DIVIDE_BY.Length - 1
+                Dim divider As Integer = DIVIDE_BY(If(ascending, DIVIDE_BY.Length - 1 - i, i))
+                If Dividers.IsLegalLS(plan.N1_LS * divider) Then
                     values.Add(plan.fout / divider)
                 End If
             Next

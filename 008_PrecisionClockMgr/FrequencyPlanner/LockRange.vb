@@ -5,13 +5,8 @@ Namespace FrequencyPlanner
     ''' FRQSEL band instead.
     ''' </summary>
     Public Class LockRange
-        Private Const FOSC_MIN_HZ As Double = 4850000000.0
-        Private Const FOSC_MAX_HZ As Double = 5670000000.0
-
-        Private _chipType As PrecisionClock.ChipTypeOption
-
+        ''' <summary>Each plan carries what its chip needs (band, dividers), so the chip adds nothing.</summary>
         Public Sub New(ByVal chipType As PrecisionClock.ChipTypeOption)
-            _chipType = chipType
         End Sub
 
         Public Function FindRange(ByVal inputCount As Integer, ByVal outputCount As Integer, ByVal plan As FrequencyPlanValuesM) As String
@@ -19,17 +14,17 @@ Namespace FrequencyPlanner
             Dim fout() As Long = {plan.fout1, plan.fout2, plan.fout3, plan.fout4, plan.fout5}
             Dim text As String = ""
             For n As Integer = 1 To Math.Min(inputCount, fin.Length)
-                text &= WriteLine("CKIN" & n, fin(n - 1), FOSC_MIN_HZ / plan.fosc, FOSC_MAX_HZ / plan.fosc)
+                text &= WriteLine("CKIN" & n, fin(n - 1), Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
             Next
             For n As Integer = 1 To Math.Min(outputCount, fout.Length)
-                text &= WriteLine("CKOUT" & n, fout(n - 1), FOSC_MIN_HZ / plan.fosc, FOSC_MAX_HZ / plan.fosc)
+                text &= WriteLine("CKOUT" & n, fout(n - 1), Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
             Next
-            Return Write(text, FOSC_MIN_HZ / plan.fosc, FOSC_MAX_HZ / plan.fosc)
+            Return Write(text, Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
         End Function
 
         Public Function FindRange(ByVal plan As FrequencyPlanValuesPin) As String
-            Dim low As Double = FOSC_MIN_HZ / plan.fosc
-            Dim high As Double = FOSC_MAX_HZ / plan.fosc
+            Dim low As Double = Dividers.FOSC_MIN_HZ / plan.fosc
+            Dim high As Double = Dividers.FOSC_MAX_HZ / plan.fosc
             Return Write(WriteLine("CKIN", plan.fin, low, high) & WriteLine("CKOUT", plan.fout, low, high), low, high)
         End Function
 
