@@ -101,7 +101,7 @@ Public Class PinPlannerTests
         Next
         pin.N1_LS = 1
         Assert.Equal(d.Count - 1, New Div34(ChipTypeOption.CDCS56804).FindDividers(pin, False).Count)
-        Assert.Equal(0, New Div34(ChipTypeOption.CDCM61004).FindDividers(pin, False).Count)
+        Assert.Null(New Div34(ChipTypeOption.CDCM61004).FindDividers(pin, False))
     End Sub
 
     <Fact> Public Sub LockRangeBracketsTheNominalFrequencies()
