@@ -12,14 +12,16 @@ Namespace FrequencyPlanner
         Public Function FindRange(ByVal inputCount As Integer, ByVal outputCount As Integer, ByVal plan As FrequencyPlanValuesM) As String
             Dim fin() As Long = {plan.fin1, plan.fin2, plan.fin3, plan.fin4}
             Dim fout() As Long = {plan.fout1, plan.fout2, plan.fout3, plan.fout4, plan.fout5}
+            Dim low As Double = Dividers.FOSC_MIN_HZ / plan.fosc
+            Dim high As Double = Dividers.FOSC_MAX_HZ / plan.fosc
             Dim text As String = ""
             For n As Integer = 1 To Math.Min(inputCount, fin.Length)
-                text &= WriteLine("CKIN" & n, fin(n - 1), Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
+                text &= WriteLine("CKIN" & n, fin(n - 1), low, high)
             Next
             For n As Integer = 1 To Math.Min(outputCount, fout.Length)
-                text &= WriteLine("CKOUT" & n, fout(n - 1), Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
+                text &= WriteLine("CKOUT" & n, fout(n - 1), low, high)
             Next
-            Return Write(text, Dividers.FOSC_MIN_HZ / plan.fosc, Dividers.FOSC_MAX_HZ / plan.fosc)
+            Return Write(text, low, high)
         End Function
 
         Public Function FindRange(ByVal plan As FrequencyPlanValuesPin) As String
