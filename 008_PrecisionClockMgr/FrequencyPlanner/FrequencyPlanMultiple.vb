@@ -66,7 +66,7 @@ Namespace FrequencyPlanner
                 Dim mStep As Long = 1
                 For n As Integer = 2 To lastInput
                     Dim s As Long = inB(n) \ GCD.ComputeGCD_Iterative(inB(n), q)
-                    mStep = mStep \ GCD.ComputeGCD_Iterative(mStep, s) * s
+                    mStep = (mStep \ GCD.ComputeGCD_Iterative(mStep, s)) * s
                     If mStep > Dividers.N3_MAX Then Exit For
                 Next
                 If mStep > Dividers.N3_MAX Then Continue For
@@ -135,7 +135,7 @@ Namespace FrequencyPlanner
 
         Private Shared Function InputDividersFit(ByVal N31 As Long, ByVal inA() As Long, ByVal inB() As Long, ByVal lastInput As Integer) As Boolean
             For n As Integer = 2 To lastInput
-                Dim n3 As Long = N31 \ inB(n) * inA(n)
+                Dim n3 As Long = (N31 \ inB(n)) * inA(n)
                 If n3 < 1 Or n3 > Dividers.N3_MAX Then Return False
             Next
             Return True
@@ -154,7 +154,7 @@ Namespace FrequencyPlanner
             n3(1) = N31
             fins(1) = fin
             For n As Integer = 2 To lastInput
-                n3(n) = N31 \ inB(n) * inA(n)
+                n3(n) = (N31 \ inB(n)) * inA(n)
                 fins(n) = CLng(Math.Round(CDbl(fin) * inA(n) / inB(n)))
             Next
             With plan
