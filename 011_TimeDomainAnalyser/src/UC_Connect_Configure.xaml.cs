@@ -66,9 +66,9 @@ namespace TimeDomainAnalyser
                     IsConfigured = IP.Equals(tmp);
                     if (IsConfigured)
                     {
-                        FenlatoFrameVariables.TDA_Wrapper.Connect(CurrentIP, true);
+                        FenlatoFrameVariables.TDA_Wrapper.APIConnect(CurrentIP, true);
                         TurnOffTDR();
-                        FenlatoFrameVariables.TDA_Wrapper.Disconnect();
+                        FenlatoFrameVariables.TDA_Wrapper.APIDisconnect();
                     }
                     // A changed address drops the old panel so the hardware or simulation path
                     // below builds a new one.
@@ -133,7 +133,7 @@ namespace TimeDomainAnalyser
                 throw new Exception(BoardModel + " is currently not supported through this software");
             }
             Drawing_Grid.Children.Clear();
-            Drawing_Grid.Children.Add(uc);
+            Drawing_Grid.Children.Add((UIElement)uc);
         }
 
         /// <summary>
@@ -146,8 +146,13 @@ namespace TimeDomainAnalyser
             {
                 throw new Exception("Invalid IP Address: " + CurrentIP);
             }
-            BoardId = FenlatoFrameVariables.TDA_Wrapper.ReadBoardID(CurrentIP);
-            BoardModelNumber = FenlatoFrameVariables.TDA_Wrapper.ReadModelNumber(CurrentIP);
+            int boardId = 0, modelNumber = 0;
+            bool isUsingNewSiLab = false;
+            FenlatoFrameVariables.TDA_Wrapper.APIConnect(CurrentIP, true);
+            FenlatoFrameVariables.TDA_Wrapper.GetBoardInfo(ref boardId, ref modelNumber, ref isUsingNewSiLab);
+            FenlatoFrameVariables.TDA_Wrapper.APIDisconnect();
+            BoardId = boardId;
+            BoardModelNumber = modelNumber;
             // Ids of zero or below mean the board could not be read, so the address is reported as
             // unreachable.
             if (BoardId <= 0)
@@ -177,7 +182,7 @@ namespace TimeDomainAnalyser
                     ushort val = 0;
                     // The register read runs only if Connect succeeded; a failed connect leaves
                     // val at 0, which turns presets off below.
-                    bool success = FenlatoFrameVariables.TDA_Wrapper.Connect(CurrentIP, true) && FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister((ushort)0, (ushort)0, (ushort)0x503, ref val);
+                    bool success = FenlatoFrameVariables.TDA_Wrapper.APIConnect(CurrentIP, true) && FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister((ushort)0, (ushort)0, (ushort)0x503, ref val);
                     // Bit 5 of register 0x503 set means the hardware has disabled the checkboxes;
                     // a read of 0xFF counts as no presets, so a blank or failed read never enables
                     // them.
@@ -195,7 +200,7 @@ namespace TimeDomainAnalyser
                         // bit is set and the two words are not both 0xFF.
                         FenlatoFrameVariables.IsUsingPresets = (valH != 0xFF || valL != 0xFF) && ((long)popup & (1L << FenlatoFrameVariables.GuiPresetIndex)) != 0;
                     }
-                    FenlatoFrameVariables.TDA_Wrapper.Disconnect();
+                    FenlatoFrameVariables.TDA_Wrapper.APIDisconnect();
                     uc = new UC_4035(UC_4035_OnLayoutUpdate);
                     break;
                 case 7133:
@@ -216,7 +221,7 @@ namespace TimeDomainAnalyser
                 throw new Exception(BoardModel + " is currently not supported through this software");
             }
             Drawing_Grid.Children.Clear();
-            Drawing_Grid.Children.Add(uc);
+            Drawing_Grid.Children.Add((UIElement)uc);
             // The scope channel list is cleared after every hardware connect, so the new board's
             // panel starts from an empty list.
             FenlatoFrameVariables.scopeChannels.Clear();
@@ -233,17 +238,17 @@ namespace TimeDomainAnalyser
         {
             ushort tdrControl = 565;
             ushort val = 0;
-            FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(0, 0, 30, ref val);
+            FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(0, 0, 30, ref val);
             // When register 30 of chip 0 reads 331, nothing is written; otherwise register 565 and
             // register 33 on chips 0 through 3 are cleared.
             if (val != 331)
             {
                 val = 0;
-                FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, 0, tdrControl, ref val);
+                FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, 0, tdrControl, ref val);
                 for (int i = 0; i < 4; i++)
                 {
                     val = 0;
-                    FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, (ushort)i, 33, ref val);
+                    FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, (ushort)i, 33, ref val);
                 }
             }
         }
@@ -265,20 +270,20 @@ namespace TimeDomainAnalyser
             // the 4035 is left with its TDR path off on disconnect.
             if (BoardId == 4035)
             {
-                FenlatoFrameVariables.TDA_Wrapper.Connect(CurrentIP,true);
+                FenlatoFrameVariables.TDA_Wrapper.APIConnect(CurrentIP,true);
                 ushort chipSel = 0;
-                FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(0, 0, 30, ref chipSel);
+                FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(0, 0, 30, ref chipSel);
                 if (chipSel != 331)
                 {
                     chipSel = 0;
-                    FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, 0, 565, ref chipSel);
+                    FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, 0, 565, ref chipSel);
                     for (int i = 0; i < 4; i++)
                     {
                         chipSel = 0;
-                        FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, (ushort)i, 33, ref chipSel);
+                        FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, (ushort)i, 33, ref chipSel);
                     }
                 }
-                FenlatoFrameVariables.TDA_Wrapper.Disconnect();
+                FenlatoFrameVariables.TDA_Wrapper.APIDisconnect();
             }
             IsConfigured = false;
             IsLoaded = false;
@@ -331,17 +336,17 @@ namespace TimeDomainAnalyser
                     }
                     if (BoardId == 4035 && FenlatoFrameVariables.IsUsingPresets)
                     {
-                        bool success = FenlatoFrameVariables.TDA_Wrapper.Connect(CurrentIP,true);
+                        bool success = FenlatoFrameVariables.TDA_Wrapper.APIConnect(CurrentIP,true);
                         // 0xD000 is written to register 0xA of chip 2 first, powering down the DAC
                         // before the BERT bit is set.
                         ushort val = 0xD000;
-                        success = success && FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, 2, 0xA, ref val); //Power Down DAC
+                        success = success && FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, 2, 0xA, ref val); //Power Down DAC
                         // 0x3 when BERT is enabled, otherwise 0x1.
                         val = (ushort)(uc.IsBertEnabled ? 0x3 : 0x1);
                         // A failed write here clears IsUsingPresets, so a later Configure skips
                         // these preset writes.
-                        FenlatoFrameVariables.IsUsingPresets = success && FenlatoFrameVariables.TDA_Wrapper.AccessBoardRegister(1, 2, 0xB, ref val); //Clear Turnoff BERT bit
-                        FenlatoFrameVariables.TDA_Wrapper.Disconnect();
+                        FenlatoFrameVariables.IsUsingPresets = success && FenlatoFrameVariables.TDA_Wrapper.APIAccessBoardRegister(1, 2, 0xB, ref val); //Clear Turnoff BERT bit
+                        FenlatoFrameVariables.TDA_Wrapper.APIDisconnect();
                     }
                     MainWindow.HandleInstrumentPanels();
                     this.Visibility = Visibility.Hidden;

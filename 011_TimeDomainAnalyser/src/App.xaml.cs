@@ -1,0 +1,8 @@
+using System.Windows;
+
+namespace TimeDomainAnalyser
+{
+    public partial class App : Application
+    {
+    }
+}
