@@ -69,13 +69,13 @@ Namespace FrequencyPlanner
 
         ''' <summary>
         ''' Locked, CKOUT1 = f3 * N2 / N1 exactly; in free run f3 becomes XA-XB / N32, so the error
-        ''' depends on f3 alone. The search is bounded to 1000 N1 values and 100 plans for each.
+        ''' depends on f3 alone. The search is bounded to 100 N1 values and 1000 plans for each.
         ''' </summary>
         Private Function Search(ByVal fin As Long, ByVal num As Long, ByVal den As Long, ByVal crystal As Func(Of Double, Double)) As FrequencyPlanListFreeRun
             Dim found As New List(Of FrequencyPlanValuesFreeRun)
             Dim fp As New FrequencyPlanMultiple
-            fp.N1_MAX_FIND = 1000
-            fp.N2_MAX_FIND = 100
+            fp.N1_MAX_FIND = 100
+            fp.N2_MAX_FIND = 1000
             Dim exact As FrequencyPlanListM = fp.FindDividers(fin, num, den, True, False, New RatioList(False), New RatioList(True), _
                 Math.Max(MINIMUM_F3_LIMIT_HZ, Dividers.F3_MIN_NARROWBAND_HZ), _
                 Function(f3 As Double) ErrorPpm(crystal(f3), f3) <= MAXIMUM_FOUT_ERROR_PPM)
