@@ -26,7 +26,7 @@ Namespace FrequencyPlanner
 
         Private Shared Function IsNarrowbandChip(ByVal chip As ChipTypeOption) As Boolean
             Select Case chip
-                Case ChipTypeOption.LMK04816, ChipTypeOption.LMK04828B, ChipTypeOption.LMK01801, ChipTypeOption.LMK04820
+                Case ChipTypeOption.LMK04816, ChipTypeOption.LMK04828B, ChipTypeOption.LMK01801, ChipTypeOption.LMK04820, ChipTypeOption.CDCM61001
                     Return False
                 Case Else
                     Return True
