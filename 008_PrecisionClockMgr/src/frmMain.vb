@@ -47,7 +47,7 @@ Public Class frmMain
 
     Public Sub New()
         Text = "PrecisionClockMgr"
-        Size = New Size(820, 640)
+        Size = New Size(820, 720)
         Dim top As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 64}
         top.Controls.AddRange(New Control() {New Label With {.Text = "Chip", .AutoSize = True}, cbxChip, chkConnect, _
             cbxSerial, btnOpen, btnReadBack, btnWriteAll, btnReset, btnStatus, chkOutputs, btnPlan, chkFreeRun, btnSaveMap, btnLoadMap})

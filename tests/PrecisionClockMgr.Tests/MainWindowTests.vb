@@ -42,9 +42,36 @@ Public Class MainWindowTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub BoardIsCheckedBeforeOpeningAndWithoutABoardTheChipIsSimulated()
+        UI.Run(Sub()
+                   Try
+                       Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", "1")
+                       Using m As frmMain = OpenMain("LMK04828H", True)
+                           Assert.Contains("EVBTypeDoesNotMatchUserChipType", m.txtLog.Text)
+                           Assert.Empty(m.pEditors.Controls)
+                       End Using
+                       Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", Nothing)
+                       Using m As frmMain = OpenMain("LMK04828H", True)
+                           Assert.Contains("CPLD configured: True, device control: True", m.txtLog.Text)
+                           m.chkOutputs.Checked = True
+                           Assert.True(m.pEditors.Controls.OfType(Of LEDControl).Last().LEDIsOn)
+                           m.btnStatus.PerformClick()
+                           Assert.Contains("Status registers: 01-00-00-1F-02", m.txtLog.Text)
+                       End Using
+                       Environment.SetEnvironmentVariable("SIUSBXP_NUM_DEVICES", "0")
+                       Using m As New frmMain
+                           Assert.False(m.chkConnect.Checked)
+                       End Using
+                   Finally
+                       Environment.SetEnvironmentVariable("SIUSBXP_NUM_DEVICES", Nothing)
+                       Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", Nothing)
+                   End Try
+               End Sub)
+    End Sub
+
     <Fact> Public Sub ExactPlanOfARegisterChipRefusesAnOutputOutOfRangeAndIsReadBackFromTheDevice()
         UI.Run(Sub()
-                   Using m As frmMain = OpenMain("LMK04828H", False)
+                   Using m As frmMain = OpenMain("LMK04828H", True)
                        Dim u As New UI
                        u.Drive(AddressOf m.btnPlan.PerformClick,
                            Sub(d) UI.SetFrequencies(d, 19.44D, 2000D),
@@ -61,6 +88,7 @@ Public Class MainWindowTests
                                UI.Click(d, "btnOk")
                            End Sub)
                        Assert.StartsWith("Output Clock Error", u.Messages.Single())
+                       Assert.True(m.glue.Connected)
                        Assert.Equal(155520000L, m.glue.planAnswer.fout1)
                        Assert.Contains("Available Loop Bandwidths", m.txtLog.Text)
                    End Using
@@ -202,7 +230,9 @@ Public Class MainWindowTests
 
     <Fact> Public Sub Si5316PlanRefusesAnInputBetweenTheBandsAndIsSetOnTheBoard()
         UI.Run(Sub()
+                   Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", "3")
                    Using m As frmMain = OpenMain("LMK01000", True)
+                       Assert.True(m.glue.Connected)
                        Dim u As New UI
                        u.Drive(AddressOf m.btnPlan.PerformClick,
                            Sub(d)
@@ -218,6 +248,7 @@ Public Class MainWindowTests
                            Sub(d) UI.Click(d, "btnOk"))
                        Assert.Equal(155520000L, m.glue.planAnswerSi5316.fin)
                    End Using
+                   Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", Nothing)
                End Sub)
     End Sub
 End Class
