@@ -16,6 +16,15 @@ Public Class MainWindowTests
         Return m
     End Function
 
+    ''' <summary>Frequency plan, with the steps run on its dialog; the plan reaches the device and is read back.</summary>
+    Private Shared Function Plan(ByVal m As frmMain, ByVal ParamArray steps() As Action(Of Form)) As UI
+        Dim u As New UI With {.SaveAs = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")}
+        u.Drive(AddressOf m.btnPlan.PerformClick, steps)
+        Assert.DoesNotContain("Frequency plan failed", m.txtLog.Text)
+        Assert.Contains("Plan written. Read back from the device:", m.txtLog.Text)
+        Return u
+    End Function
+
     Private Shared Function Answer(ByVal d As Form) As String
         Return UI.All(d).OfType(Of RichTextBox).First(Function(r) r.Visible).Text
     End Function
@@ -72,8 +81,7 @@ Public Class MainWindowTests
     <Fact> Public Sub ExactPlanOfARegisterChipRefusesAnOutputOutOfRangeAndIsReadBackFromTheDevice()
         UI.Run(Sub()
                    Using m As frmMain = OpenMain("LMK04828H", True)
-                       Dim u As New UI
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Dim u As UI = Plan(m,
                            Sub(d) UI.SetFrequencies(d, 19.44D, 2000D),
                            Sub(d) UI.Click(d, "btnNextConfiguration"),
                            Sub(d)
@@ -97,9 +105,8 @@ Public Class MainWindowTests
     <Fact> Public Sub InexactPlanListsPlansSavesThemAndTakesOtherDividers()
         UI.Run(Sub()
                    Using m As frmMain = OpenMain("LMK04828H", False)
-                       Dim u As New UI With {.SaveAs = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")}
                        Dim nc1 As Integer
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Dim u As UI = Plan(m,
                            Sub(d)
                                UI.Find(Of NumericUpDown)(d, "nudCountInput").Value = 2
                                UI.Find(Of NumericUpDown)(d, "nudCountOutput").Value = 2
@@ -139,8 +146,7 @@ Public Class MainWindowTests
     <Fact> Public Sub FrameSyncPlanSetsTheInputRatesAndIsReadBackWithFrameSync()
         UI.Run(Sub()
                    Using m As frmMain = OpenMain("LMK04828H", False)
-                       Dim u As New UI
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Plan(m,
                            Sub(d)
                                UI.Find(Of CheckBox)(d, "cbxEnableFSYNC").Checked = True
                                UI.SetFrequencies(d, 19.44D, 155.52D)
@@ -163,8 +169,7 @@ Public Class MainWindowTests
         UI.Run(Sub()
                    Using m As frmMain = OpenMain("LMK04828H", False)
                        m.chkFreeRun.Checked = True
-                       Dim u As New UI
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Dim u As UI = Plan(m,
                            Sub(d)
                                UI.SetFrequencies(d, 19.44D, 155.52D)
                                UI.Find(Of NumericUpDown)(d, "nudXAXBFreq").Value = 50D
@@ -197,10 +202,10 @@ Public Class MainWindowTests
 
     <Fact> Public Sub PinPlanIsChosenFromTheTableAndSetOnThePins()
         UI.Run(Sub()
-                   Using m As frmMain = OpenMain("LMK04826", False)
-                       Dim u As New UI
+                   Using m As frmMain = OpenMain("LMK04826", True)
+                       Assert.True(m.glue.Connected)
                        Dim fout As Long
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Plan(m,
                            Sub(d)
                                UI.Find(Of RadioButton)(d, "rbSonet").Checked = True
                                UI.Click(d, "btnNextConfig")
@@ -233,8 +238,7 @@ Public Class MainWindowTests
                    Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", "3")
                    Using m As frmMain = OpenMain("LMK01000", True)
                        Assert.True(m.glue.Connected)
-                       Dim u As New UI
-                       u.Drive(AddressOf m.btnPlan.PerformClick,
+                       Plan(m,
                            Sub(d)
                                UI.Find(Of NumericUpDown)(d, "nudFin").Value = 25D
                                UI.Click(d, "btnNext1")
