@@ -67,6 +67,9 @@ Public Class frmMain
 
     ' Job 1: choose, check the board and open; then the editors are built and read back.
     Private Sub btnOpen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpen.Click
+        pEditors.Controls.Clear()
+        settingEditors.Clear()
+        pinEditors.Clear()
         Try
             glue.SetChipType(CType([Enum].Parse(GetType(ChipTypeOption), cbxChip.Text), ChipTypeOption))
             glue.allowUpdate = True
@@ -90,9 +93,6 @@ Public Class frmMain
     ' Job 2: one editor for each setting and pin, each writing through Glue.
     Private Sub LoadEditors()
         glue.allowUpdate = False
-        pEditors.Controls.Clear()
-        settingEditors.Clear()
-        pinEditors.Clear()
         If glue.DeviceHasRegisters Then
             bwsel = New ctlNumberBox With {.ControlMax = 15}
             glue.LoadControl(PrecisionClockSettingType.BWSEL_REG, bwsel)

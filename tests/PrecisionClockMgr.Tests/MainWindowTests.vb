@@ -54,18 +54,16 @@ Public Class MainWindowTests
     <Fact> Public Sub BoardIsCheckedBeforeOpeningAndWithoutABoardTheChipIsSimulated()
         UI.Run(Sub()
                    Try
-                       Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", "1")
-                       Using m As frmMain = OpenMain("LMK04828H", True)
-                           Assert.Contains("EVBTypeDoesNotMatchUserChipType", m.txtLog.Text)
-                           Assert.Empty(m.pEditors.Controls)
-                       End Using
-                       Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", Nothing)
                        Using m As frmMain = OpenMain("LMK04828H", True)
                            Assert.Contains("CPLD configured: True, device control: True", m.txtLog.Text)
                            m.chkOutputs.Checked = True
                            Assert.True(m.pEditors.Controls.OfType(Of LEDControl).Last().LEDIsOn)
                            m.btnStatus.PerformClick()
                            Assert.Contains("Status registers: 01-00-00-1F-02", m.txtLog.Text)
+                           Environment.SetEnvironmentVariable("SIUSBXP_EVB_TYPE", "1")
+                           m.btnOpen.PerformClick()
+                           Assert.Contains("EVBTypeDoesNotMatchUserChipType", m.txtLog.Text)
+                           Assert.Empty(m.pEditors.Controls)
                        End Using
                        Environment.SetEnvironmentVariable("SIUSBXP_NUM_DEVICES", "0")
                        Using m As New frmMain
