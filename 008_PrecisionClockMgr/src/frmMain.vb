@@ -98,6 +98,14 @@ Public Class frmMain
             glue.LoadControl(PrecisionClockSettingType.BWSEL_REG, bwsel)
             AddHandler bwsel.ControlValueChanged, Sub() glue.WriteSetting(PrecisionClockSettingType.BWSEL_REG, CInt(bwsel.ControlValue), False)
             AddEditor(PrecisionClockSettingType.BWSEL_REG, bwsel)
+            Dim ckConfig As New ctlComboBox
+            glue.LoadControl(PrecisionClockSettingType.CK_CONFIG_REG, ckConfig)
+            AddHandler ckConfig.Selected_Index_Changed, Sub() glue.WriteSetting(PrecisionClockSettingType.CK_CONFIG_REG, ckConfig.SelectedIndex, False)
+            AddEditor(PrecisionClockSettingType.CK_CONFIG_REG, ckConfig)
+            Dim freeRun As New LEDControl
+            glue.LoadControl(PrecisionClockSettingType.FREE_RUN, freeRun)
+            AddHandler freeRun.LEDClicked, Sub() glue.WriteSetting(PrecisionClockSettingType.FREE_RUN, If(freeRun.LEDIsOn, 1, 0), False)
+            AddEditor(PrecisionClockSettingType.FREE_RUN, freeRun)
             For Each t As PrecisionClockSettingType In checkSettings
                 Dim chk As New CheckBox With {.AutoSize = True}
                 glue.LoadControl(t, chk, tips)
@@ -146,6 +154,10 @@ Public Class frmMain
         Dim c As Control = settingEditors(settingType)
         If TypeOf c Is CheckBox Then
             CType(c, CheckBox).Checked = newValue <> 0
+        ElseIf TypeOf c Is LEDControl Then
+            CType(c, LEDControl).LEDIsOn = newValue <> 0
+        ElseIf TypeOf c Is ctlComboBox Then
+            CType(c, ctlComboBox).SelectedIndex = CInt(newValue)
         Else
             CType(c, ctlNumberBox).ControlValue = CLng(newValue)
         End If

@@ -158,6 +158,7 @@ Public Class MainWindowTests
                                UI.Click(d, "btnOk")
                            End Sub)
                        Assert.True(m.glue.useFsync)
+                       Assert.Equal(1, m.pEditors.Controls.OfType(Of ctlComboBox).Single().SelectedIndex)
                        Assert.True(m.glue.IsFsyncEnabled)
                    End Using
                End Sub)
@@ -193,6 +194,7 @@ Public Class MainWindowTests
                            End Sub)
                        Assert.StartsWith("XA-XB frequency is out of range", u.Messages.Single())
                        Assert.Equal(40000000L, m.glue.planAnswer.xaxbFreq)
+                       Assert.True(m.pEditors.Controls.OfType(Of LEDControl).First().LEDIsOn)
                        Assert.Contains("Free Run Mode Enabled", m.txtLog.Text)
                    End Using
                End Sub)
