@@ -3,10 +3,10 @@ Imports MCUInterface
 
 ''' <summary>
 ''' The main window. It owns a Glue: the chip is chosen and opened on the evaluation board (by the
-''' serial number of an attached board) or in simulation, the settings and pins that Glue names are
-''' edited through Glue.LoadControl/LoadControlPin and WriteSetting/WriteSettingPin, and the
-''' frequency planner of the chip is opened, its plan copied into Glue, written to the device and
-''' read back.
+''' serial number of an attached board) or in simulation, the settings and pins that Glue names (and
+''' the frame-sync and free-run settings) are edited through Glue.LoadControl/LoadControlPin and
+''' WriteSetting/WriteSettingPin, and the frequency planner of the chip is opened, its plan copied
+''' into Glue, written to the device and read back.
 ''' </summary>
 Public Class frmMain
     Inherits Form
@@ -40,7 +40,6 @@ Public Class frmMain
     Public pEditors As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 190, .AutoScroll = True}
     Public txtLog As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ReadOnly = True, _
         .ScrollBars = ScrollBars.Both, .WordWrap = False, .Font = New Font(FontFamily.GenericMonospace, 8)}
-    Public bwsel As ctlNumberBox
     Private tips As New ToolTip
     Private settingEditors As New Dictionary(Of PrecisionClockSettingType, Control)
     Private pinEditors As New Dictionary(Of String, Control)
@@ -94,7 +93,7 @@ Public Class frmMain
     Private Sub LoadEditors()
         glue.allowUpdate = False
         If glue.DeviceHasRegisters Then
-            bwsel = New ctlNumberBox With {.ControlMax = 15}
+            Dim bwsel As New ctlNumberBox With {.ControlMax = 15}
             glue.LoadControl(PrecisionClockSettingType.BWSEL_REG, bwsel)
             AddHandler bwsel.ControlValueChanged, Sub() glue.WriteSetting(PrecisionClockSettingType.BWSEL_REG, CInt(bwsel.ControlValue), False)
             AddEditor(PrecisionClockSettingType.BWSEL_REG, bwsel)
