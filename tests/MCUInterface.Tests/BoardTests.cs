@@ -60,7 +60,7 @@ namespace MCUInterface.Tests
 			Assert.Equal(new byte[] { 0, 1, 2, 3 }, mcu.CommunicateWithSlaveDevice(0xA0, ref address, 3, 0));
 			Assert.Equal(new byte[] { 0, 0 }, mcu.CommunicateWithSlaveDevice(0xB2, ref none, 1, 0));
 
-			var ex = Assert.Throws<CommunicationException>(() => mcu.CommunicateWithSlaveDevice(0x50, ref address, 1, 0));
+			var ex = Assert.Throws<CommunicationException>(() => mcu.CommunicateWithSlaveDevice(0x70, ref address, 1, 0));
 			Assert.Equal(1, ex.ErrorCode);
 			mcu.Close();
 		}
