@@ -59,25 +59,10 @@ static const char *env(const char *name, const char *fallback)
 	return v && *v ? v : fallback;
 }
 
-/* Loads a register map text file ("DECIMAL_ADDRESS,HEXh # comment" lines) into the register file. */
-static void load_regmap(const char *path)
-{
-	char line[256];
-	unsigned address, value;
-	FILE *f = fopen(path, "r");
-	if (!f) return;
-	while (fgets(line, sizeof line, f))
-		if (sscanf(line, " %u , %xh", &address, &value) == 2 && address < 256)
-			board.regs[address] = (unsigned char)value;
-	fclose(f);
-}
-
 /* ===== board_init: what the attached board holds when it is plugged in ==================
  * Environment (board_init runs again whenever a SIUSBXP_ variable changes):
  *   SIUSBXP_SERIAL     USB serial number of the board's MCU
  *   SIUSBXP_NUM_DEVICES 0: no board attached (read at every call; default one board)
- *   SIUSBXP_DUT_REGMAP register map text file loaded into the clock chip's register file
- *   SIUSBXP_SLAVES     extra slave addresses (hex, comma separated) that answer, memory 0
  *   SIUSBXP_EVB_TYPE   board type in the EEPROM's byte 0 (PrecisionClockEVB.EEPROM.EVBType: 1 X7A_PLL
  *                      ... 10 X4A_PLL_EXTENDED; 255 blank, read as not_available); default 2, X7A_LVPECL
  * The board's I2C devices, as the PrecisionClock and PrecisionClockEVB classes of 008 read them:
@@ -85,13 +70,9 @@ static void load_regmap(const char *path)
  * RSTb high), the EEPROM at 50h and the serial-number device at 5Ah (the serial number, 8 bytes). */
 static void board_init(void)
 {
-	const char *s;
 	memset(&board, 0, sizeof board);
 	snprintf(board.serial, sizeof board.serial, "%s", env("SIUSBXP_SERIAL", "EVB0001"));
-	snprintf(board.description, sizeof board.description, "%s", "USBXpress Device");
-	load_regmap(env("SIUSBXP_DUT_REGMAP", ""));
-	for (s = env("SIUSBXP_SLAVES", ""); *s; s += strcspn(s, ","), s += *s == ',')
-		board.slaves[strtoul(s, NULL, 16) & 0xFF].present = 1;
+	snprintf(board.description, sizeof board.description, "%s", "Clock evaluation board");
 	board.slaves[0x20].present = 1;
 	board.slaves[0x20].mem[0] = 0x01;
 	board.slaves[0x50].present = 1;
@@ -220,7 +201,7 @@ int SI_GetNumDevices(int *numDevices)
 
 int SI_GetProductString(int deviceNum, char *buffer, int flags)
 {
-	const char *s[] = { board.serial, board.description, "10C4", "EA61" };
+	const char *s[] = { board.serial, board.description, "0001", "0001" };
 	board_check();
 	if (deviceNum < 0 || deviceNum >= num_devices()) return SI_DEVICE_NOT_FOUND;
 	if (flags < 0 || flags > 3) return SI_INVALID_PARAMETER;

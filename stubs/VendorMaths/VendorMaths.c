@@ -1,7 +1,7 @@
 /*
  * Stand-in for the vendor maths libraries FENLATIA_Helpers.dll, ml4.dll (lib\mldivide32|64) and
  * interp_Sparam.dll, which can't be had. It holds only the functions that 013's own methods call:
- * mLdivide (least squares, as MATLAB's x \ y) and the linear interpolation of complex samples
+ * mLdivide (least squares, x \ y) and the linear interpolation of complex samples
  * onto a new frequency grid (interp_Sparam, ml_interp_Sparam_C, ml_linearInterp_c).
  * BELMEVEL.dll.config maps the three library names to this one under Mono.
  */

@@ -21,10 +21,9 @@ namespace MCUInterface.Tests
 	/// <summary>Each test plugs in a fresh board of the SiUSBXp stand-in (one process-wide board, so one class).</summary>
 	public class BoardTests
 	{
-		static F32xMCUCommunication PlugIn(string serial, string slaves = "")
+		static F32xMCUCommunication PlugIn(string serial)
 		{
 			Environment.SetEnvironmentVariable("SIUSBXP_NUM_DEVICES", "1");
-			Environment.SetEnvironmentVariable("SIUSBXP_SLAVES", slaves);
 			Environment.SetEnvironmentVariable("SIUSBXP_SERIAL", serial);
 			return new F32xMCUCommunication();
 		}
@@ -53,15 +52,13 @@ namespace MCUInterface.Tests
 		[Fact]
 		public void SlaveDeviceKeepsWhatIsWrittenAndAnAbsentOneFails()
 		{
-			F32xMCUCommunication mcu = PlugIn("EVB-SLAVE", "A0,b2");
+			F32xMCUCommunication mcu = PlugIn("EVB-SLAVE");
 			mcu.Open(0);
-			byte[] write = { 0x05, 1, 2, 3 }, address = { 0x05 }, none = null;
-			mcu.CommunicateWithSlaveDevice(0xA0, ref write, 0, 0);
-			Assert.Equal(new byte[] { 0, 1, 2, 3 }, mcu.CommunicateWithSlaveDevice(0xA0, ref address, 3, 0));
-			Assert.Equal(new byte[] { 0, 0 }, mcu.CommunicateWithSlaveDevice(0xB2, ref none, 1, 0));
+			byte[] write = { 0x05, 1, 2, 3 }, address = { 0x05 };
+			mcu.CommunicateWithSlaveDevice(0x50, ref write, 0, 0);
+			Assert.Equal(new byte[] { 0, 1, 2, 3 }, mcu.CommunicateWithSlaveDevice(0x50, ref address, 3, 0));
 
-			var ex = Assert.Throws<CommunicationException>(() => mcu.CommunicateWithSlaveDevice(0x70, ref address, 1, 0));
-			Assert.Equal(1, ex.ErrorCode);
+			Assert.Throws<CommunicationException>(() => mcu.CommunicateWithSlaveDevice(0x70, ref address, 1, 0));
 			mcu.Close();
 		}
 

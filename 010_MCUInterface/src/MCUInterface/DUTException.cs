@@ -79,12 +79,6 @@ namespace MCUInterface
 		/// <param name="message">The message to be saved in the exception</param>
 		public CommunicationException(int errorCode, string message) : base(message)
 		{
-			ErrorCode = errorCode;
 		}
-
-		/// <summary>
-		/// The USBXpress status or the MCU's status byte; 0 when the error has no code.
-		/// </summary>
-		public int ErrorCode { get; private set; }
 	}
 }
