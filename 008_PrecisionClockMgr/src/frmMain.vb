@@ -69,13 +69,18 @@ Public Class frmMain
         pEditors.Controls.Clear()
         settingEditors.Clear()
         pinEditors.Clear()
+        Dim previousChip As ChipTypeOption = glue.CurrentChipType
         Try
             glue.SetChipType(CType([Enum].Parse(GetType(ChipTypeOption), cbxChip.Text), ChipTypeOption))
             glue.allowUpdate = True
             If chkConnect.Checked Then
                 Dim status As PrecisionClockMgr.Glue.EVBStatusType = glue.CheckEVBConnectivity(cbxSerial.Text)
                 Log("Board " & cbxSerial.Text & ": " & status.ToString & " (" & glue.CurrentEVBType.ToString & ")")
-                If status <> PrecisionClockMgr.Glue.EVBStatusType.EverythingIsFine Then Return
+                If status <> PrecisionClockMgr.Glue.EVBStatusType.EverythingIsFine Then
+                    ' The device of the previous chip stays open, so Glue keeps that chip.
+                    glue.SetChipType(previousChip)
+                    Return
+                End If
                 glue.Open(True, True)
                 Log("CPLD configured: " & glue.ConfigureCPLD().ToString & ", device control: " & glue.CheckDeviceControl().ToString)
             Else
@@ -248,7 +253,7 @@ Public Class frmMain
                     glue.inputCount = f.CountInput
                     glue.outputCount = f.CountOutput
                 End Using
-            ElseIf chkFreeRun.Checked Then
+            ElseIf chkFreeRun.Checked AndAlso glue.IsNarrowband Then
                 Using f As New frmFrequencyPlannerFreeRun2
                     f.ChipType = chip
                     If f.ShowDialog(Me) <> DialogResult.OK Then Return
@@ -306,6 +311,10 @@ Public Class frmMain
     End Sub
 
     Public Sub LoadRegisterMap(ByVal fileName As String)
+        If Not glue.DeviceHasRegisters Then
+            Log("A register map is read back for register chips only.")
+            Return
+        End If
         Try
             glue.dut.ReadRegisterMapFile(fileName)
             Log("Register map read from " & fileName)
