@@ -7,7 +7,7 @@ Namespace FrequencyPlanner
     Public Class FrequencyPlanMultiple
         ''' <summary>How many N1 values (fosc from its low end upward) the search tries.</summary>
         Public N1_MAX_FIND As Integer = 10000
-        ''' <summary>How many plans (N2 values, f3 from its high end downward) each N1 gives at most.</summary>
+        ''' <summary>How many plans (N2 values, f3 from its low end upward) each N1 gives at most.</summary>
         Public N2_MAX_FIND As Integer = 100
 
         Public Function FindDividers(ByVal fin As Long, ByVal num As Long, ByVal den As Long, _
@@ -75,11 +75,11 @@ Namespace FrequencyPlanner
                 Dim mHigh As Long = CLng(Math.Floor(fin / (q * f3Min)))
                 mHigh = Math.Min(mHigh, Dividers.N3_MAX \ q)
                 mHigh = Math.Min(mHigh, Dividers.HS_MAX * Dividers.LS_MAX \ p)
-                mLow = ((mLow + mStep - 1) \ mStep) * mStep
+                mHigh = (mHigh \ mStep) * mStep
 
                 Dim found As Integer = 0
-                Dim m As Long = mLow
-                While m <= mHigh And found < N2_MAX_FIND
+                Dim m As Long = mHigh
+                While m >= mLow And found < N2_MAX_FIND
                     Dim N31 As Long = m * q
                     Dim n2hs As Integer
                     Dim n2ls As Long
@@ -89,7 +89,7 @@ Namespace FrequencyPlanner
                             useNarrowband, useFsync, inputRatios, outputRatios))
                         found += 1
                     End If
-                    m += mStep
+                    m -= mStep
                 End While
             Next
             Return list
