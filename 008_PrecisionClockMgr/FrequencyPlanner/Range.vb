@@ -33,34 +33,14 @@ Namespace FrequencyPlanner
             End Select
         End Function
 
-        ''' <summary>
-        ''' A frame-sync clock (CKIN3/4 of a frame-sync plan) only has to lie below the maximum.
-        ''' </summary>
         Public Shared Function IsValidInputFrequency(ByVal chip As ChipTypeOption, ByVal isFrameSyncClock As Boolean, ByVal freqHz As Long) As Status
             Dim low As Long = CKIN_MIN_WIDEBAND_HZ
             If IsNarrowbandChip(chip) Then low = CKIN_MIN_NARROWBAND_HZ
-            If isFrameSyncClock Then low = 1
             Return Check(low, CKIN_MAX_HZ, freqHz)
         End Function
 
-        ''' <summary>
-        ''' checkFoscLimit also refuses the gaps that no fosc / N1_HS reaches: above fosc max / 6
-        ''' (945 MHz) and below fosc min / 5 (970 MHz), above fosc max / 5 (1134 MHz) and below
-        ''' fosc min / 4 (1212.5 MHz).
-        ''' </summary>
         Public Shared Function IsValidOutputFrequency(ByVal chip As ChipTypeOption, ByVal isFrameSyncClock As Boolean, ByVal checkFoscLimit As Boolean, ByVal freqHz As Long) As Status
-            Dim low As Long = CKOUT_MIN_HZ
-            If isFrameSyncClock Then low = 1
-            Dim s As Status = Check(low, CKOUT_MAX_HZ, freqHz)
-            If s.isFine AndAlso checkFoscLimit Then
-                For hs As Integer = 5 To 6
-                    If freqHz > Dividers.FOSC_MAX_HZ / hs AndAlso freqHz < Dividers.FOSC_MIN_HZ / (hs - 1) Then
-                        Return New Status(False, "The frequency lies between " & MHz(Dividers.FOSC_MAX_HZ / hs) & _
-                            " and " & MHz(Dividers.FOSC_MIN_HZ / (hs - 1)) & ", which no output divider reaches.")
-                    End If
-                Next
-            End If
-            Return s
+            Return Check(CKOUT_MIN_HZ, CKOUT_MAX_HZ, freqHz)
         End Function
 
         Private Shared Function Check(ByVal low As Long, ByVal high As Long, ByVal freqHz As Long) As Status

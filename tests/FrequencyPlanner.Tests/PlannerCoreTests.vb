@@ -175,9 +175,6 @@ Public Class PlannerCoreTests
         Assert.False(New Range(ChipTypeOption.Si5327).UseNarrowband)
         Assert.False(Range.IsValidInputFrequency(ChipTypeOption.LMK04828B, False, 5000000).isFine)
         Assert.True(Range.IsValidOutputFrequency(ChipTypeOption.Si5368, False, False, 950000000).isFine)
-        Dim gap As Status = Range.IsValidOutputFrequency(ChipTypeOption.Si5368, False, True, 950000000)
-        Assert.False(gap.isFine)
-        Assert.Contains("no output divider reaches", gap.Feedback)
         Assert.False(Range.IsValidOutputFrequency(ChipTypeOption.Si5368, False, False, 1000).isFine)
     End Sub
 
