@@ -1,3 +1,4 @@
+using System;
 using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
@@ -11,8 +12,8 @@ namespace ML_Device_GUI.AppCode.MainDisplay
 {
     /// <summary>
     /// The TDR view: configures and runs a TDR measurement through 006's wrapper on the board at
-    /// the address of the parent window's IP box, with the clock mode chosen on the option panel,
-    /// and draws each channel's step response.
+    /// the address of the parent window's IP box, with the clock mode and channels chosen on the
+    /// option panel, and draws each channel's step response.
     /// </summary>
     public class UC_Device : UserControl
     {
@@ -45,7 +46,8 @@ namespace ML_Device_GUI.AppCode.MainDisplay
             string ip = ((TextBox)parent.FindName("txtIP")).Text;
             Si5436Mode mode = FenlatoFrameVariables.UC_Instrument_Connect_Interface.Si5436Mode;
             ClockMode clock = mode == Si5436Mode.External || mode == Si5436Mode.ExternalClock ? ClockMode.External : ClockMode.Loopback;
-            int[] channels = { 1, 1 };
+            // One channel for each scope channel that the option panel enabled, at least one.
+            int[] channels = Enumerable.Repeat(1, Math.Max(1, FenlatoFrameVariables.scopeChannels.Count)).ToArray();
             double timeBase = 0, frequencyBase = 0;
             int timeResolution = 0, frequencyResolution = 0;
             if (!tdr.APIConnect(ip, true))
