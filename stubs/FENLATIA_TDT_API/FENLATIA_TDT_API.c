@@ -774,13 +774,6 @@ EXPORT bool8 fenlatia_SetTxOff(Handle *h, int *ch, int n, int off)
     return 1;
 }
 
-EXPORT bool8 fenlatia_ReadTXLock(Handle *h, int ch, int *status)
-{
-    if (!h || !h->configured || ch < 0 || ch >= NTX) return 0;
-    *status = !h->tx_off[ch];
-    return 1;
-}
-
 #define MAXSYM (2 * MAXN / SPU + 16)
 
 /* The first count bits of a channel's pattern (PRBS from an all-ones seed, channel ch starting

@@ -1,7 +1,7 @@
 /*
  * Stand-in for SiUSBXp.Dll, the USBXpress driver of the clock evaluation board's USB MCU
- * (010_MCUInterface/src/MCUInterface/USBXpress.cs). It exports the SI_ functions that file
- * declares and plays the board's MCU for the packet protocol of F32xMCUCommunication.cs:
+ * (010_MCUInterface/src/MCUInterface/USBXpress.cs). It exports the SI_ functions of that file
+ * that the project calls and plays the board's MCU for the packet protocol of F32xMCUCommunication.cs:
  * every SI_Write is one command packet, whose reply (status byte 0 first) waits in the
  * receive queue for SI_Read.
  *
@@ -80,6 +80,12 @@ static void board_init(void)
 	board.slaves[0x50].mem[0] = (unsigned char)strtoul(env("SIUSBXP_EVB_TYPE", "2"), NULL, 0);
 	board.slaves[0x5A].present = 1;
 	strncpy((char *)board.slaves[0x5A].mem, board.serial, 8);
+	/* Analog inputs: the supply rails through halving dividers, as 10-bit codes of the 3.3 V
+	 * reference (V / 2 / 3.3 V * 1024): 0 USB 5 V, 1 3.3 V, 2 2.5 V, 3 1.8 V; 31 is ground. */
+	board.analog_in[0] = 776;
+	board.analog_in[1] = 512;
+	board.analog_in[2] = 388;
+	board.analog_in[3] = 279;
 	board.micro_major = 1;
 	board.micro_minor = 0x00;
 }
@@ -253,13 +259,6 @@ int SI_SetTimeouts(int readTimeout, int writeTimeout)
 {
 	read_timeout = readTimeout;
 	write_timeout = writeTimeout;
-	return SI_SUCCESS;
-}
-
-int SI_GetTimeouts(int *readTimeout, int *writeTimeout)
-{
-	*readTimeout = read_timeout;
-	*writeTimeout = write_timeout;
 	return SI_SUCCESS;
 }
 

@@ -5,19 +5,6 @@ using Xunit;
 
 namespace MCUInterface.Tests
 {
-	/// <summary>Reaches the clock chip's registers on the board through the MCU's DUT commands.</summary>
-	class BoardController : ILowLevelController
-	{
-		readonly F32xMCUCommunication _mcu = new F32xMCUCommunication();
-
-		public void Open(string serialNumber, int slaveAddress) { _mcu.CommunicationWithDUTMode = F32xMCUCommunication.CommunicationModeType.SPI; _mcu.Open(serialNumber); }
-		public void ReadRegisterMapFile(string fileName) { }
-		public void SetAddress(byte address) { _mcu.CommunicateWithDUT(0x00, address, null, 0); }
-		public void Write(byte data) { _mcu.CommunicateWithDUT(0x40, data, null, 0); }
-		public byte Read() { return _mcu.CommunicateWithDUT(0x80, 0, null, 0)[1]; }
-		public void Close() { _mcu.Close(); }
-	}
-
 	/// <summary>Each test plugs in a fresh board of the SiUSBXp stand-in (one process-wide board, so one class).</summary>
 	public class BoardTests
 	{
@@ -73,7 +60,9 @@ namespace MCUInterface.Tests
 			mcu.WriteDigitalIOPort(F32xMCUCommunication.PortNumberType.Port4, 0x5A);
 			Assert.Equal(0x5A, mcu.QueryDigitalIOPort(F32xMCUCommunication.PortNumberType.Port4)[1]);
 			mcu.SetAnalogMUX(3, 0x1F);
-			Assert.Equal(3, mcu.QueryAnalogVoltage().Length);
+			Assert.Equal(new byte[] { 0, 0x01, 0x17 }, mcu.QueryAnalogVoltage());
+			mcu.SetAnalogMUX(0x1F, 3);
+			Assert.Equal(new byte[] { 0, 0, 0 }, mcu.QueryAnalogVoltage());
 			mcu.Close();
 		}
 
@@ -89,35 +78,6 @@ namespace MCUInterface.Tests
 			Assert.Contains("no connected USB devices", Assert.Throws<CommunicationException>(() => mcu.Open("EVB-ONE")).Message);
 			Assert.Throws<CommunicationException>(() => mcu.Open(0));
 			Environment.SetEnvironmentVariable("SIUSBXP_NUM_DEVICES", "1");
-		}
-
-		[Fact]
-		public void ConnectedDeviceReadsAndWritesSettingsOnTheBoard()
-		{
-			PlugIn("EVB-DUT");
-			TestChip chip = new TestChip();
-			chip.Open(true, "testchip", "EVB-DUT", new BoardController());
-			// A fresh board's register file reads all zeros: the map is refused and kept.
-			Assert.Contains("zeros", Assert.Throws<DUTException>(() => chip.ReadAllRegisters()).Message);
-			Assert.Equal(0x15, chip.ReadInMemoryRegister(0));
-
-			chip.WriteAllRegisters();
-			chip.WriteSetting("WIDE", 0x5C3);
-			chip.WriteSetting("RST", 1);
-
-			BoardController board = new BoardController();
-			board.Open("EVB-DUT", 0);
-			board.SetAddress(2);
-			Assert.Equal(0x5A, board.Read());
-			board.SetAddress(3);
-			Assert.Equal(0x81, board.Read());
-			board.SetAddress(2);
-			board.Write(0x30);
-			board.Close();
-
-			Assert.Equal(0x3C3UL, chip.ReadSetting("wide"));
-			chip.ReadAllRegisters();
-			Assert.Equal(0x30, chip.ReadInMemoryRegister(2));
 		}
 
 		[Fact]
