@@ -51,7 +51,7 @@ static struct {
 
 static char env_seen[1024] = "-";
 static unsigned char rx[300];
-static int rx_len, opened, read_timeout = 5000, write_timeout = 5000;
+static int rx_len, opened;
 
 static const char *env(const char *name, const char *fallback)
 {
@@ -255,10 +255,9 @@ int SI_Read(unsigned int handle, unsigned char *buffer, int n, int *returned, lo
 	return k < n ? SI_READ_TIMED_OUT : SI_SUCCESS;
 }
 
+/* Every reply is queued before SI_Read asks for it, so no call waits and the timeouts change nothing. */
 int SI_SetTimeouts(int readTimeout, int writeTimeout)
 {
-	read_timeout = readTimeout;
-	write_timeout = writeTimeout;
 	return SI_SUCCESS;
 }
 
