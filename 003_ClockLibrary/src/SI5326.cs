@@ -121,9 +121,15 @@ namespace ClockLibrary
                 // This limit is static and applies to every FrequencyPlanInexact in the process,
                 // not just this instance.
                 FrequencyPlanInexact.MAXIMUM_FOUT_ERROR_PPM = Convert.ToDouble(1);
-                // Item(0) is read below without a count check, so an empty inexact list throws
-                // instead of returning.
+                // An empty inexact list means no plan exists; the register lists are cleared and
+                // NaN is returned.
                 FrequencyPlanListInexact FPLI_Inexact = FPInexact.GetFrequencyPlans((long)(nud_ClockInput * 1000000), (Int64)nud_Numerator, (Int64)nud_Denominator);
+                if (FPLI_Inexact.Count == 0)
+                {
+                    siAddress.Clear();
+                    siData.Clear();
+                    return double.NaN;
+                }
 
                 //SI5326 data calculation
                 Si5326DataCalculation(ref siAddress, siData, 
