@@ -52,12 +52,12 @@ namespace IXROREL.Logging
                 {
                     Logger.LogLine(String.Join(Environment.NewLine, hierarchyLogs), true);
                     var indent = new String(' ', hierarchyDepth * HIERARCHY_SPACES);
-                    var firstIdx = 0;
-                    // This finds the first entry indented at least to the current depth. At depth
-                    // 0 the indent is empty, so the index is 0 and the whole buffer is cleared.
-                    for (; firstIdx < count; firstIdx++)
+                    var firstIdx = count;
+                    // This finds the start of the trailing run of entries indented at least to the current
+                    // depth. At depth 0 the indent is empty, so the index is 0 and the whole buffer is cleared.
+                    for (; firstIdx > 0; firstIdx--)
                     {
-                        if (hierarchyLogs[firstIdx].StartsWith(indent))
+                        if (!hierarchyLogs[firstIdx - 1].StartsWith(indent))
                             break;
                     }
                     // Removing from the end keeps the lower indices stable during removal.
