@@ -395,15 +395,18 @@ namespace FENLATIA.Wrapper
         /// <summary>
         /// Daughter-card access is a two-step sequence. First the target address is written to
         /// register 32, then the data is moved through register 33 using op. The two steps must
-        /// stay in this order. This method does not take the lock, so calls on this wrapper from
-        /// other threads can interleave between the steps.
+        /// stay in this order. This method holds the lock across both steps, so calls on this
+        /// wrapper from other threads cannot interleave between them.
         /// </summary>
         public void AccessDaughterCardRegister(Operation op, ushort address, ref ushort data)
         {
-            // This write sets which daughter-card register the following access to register 33
-            // targets.
-            AccessBoardRegister(_instance, 0x1, 0, 32, ref address); // Set to read/write last register address
-            AccessBoardRegister(_instance, (ushort)op, 0, 33, ref data);
+            lock (ConnectionLockMonitor)
+            {
+                // This write sets which daughter-card register the following access to register 33
+                // targets.
+                AccessBoardRegister(_instance, 0x1, 0, 32, ref address); // Set to read/write last register address
+                AccessBoardRegister(_instance, (ushort)op, 0, 33, ref data);
+            }
         }
 
         /// <summary>
