@@ -232,7 +232,7 @@ int SI_Close(unsigned int handle)
 	return SI_SUCCESS;
 }
 
-int SI_Write(unsigned int handle, unsigned char *buffer, int n, int *written, long long overlapped)
+int SI_Write(unsigned int handle, unsigned char *buffer, int n, int *written, void *overlapped)
 {
 	*written = 0;
 	if (handle != HANDLE || opened == 0) return SI_INVALID_HANDLE;
@@ -242,7 +242,7 @@ int SI_Write(unsigned int handle, unsigned char *buffer, int n, int *written, lo
 	return SI_SUCCESS;
 }
 
-int SI_Read(unsigned int handle, unsigned char *buffer, int n, int *returned, long long overlapped)
+int SI_Read(unsigned int handle, unsigned char *buffer, int n, int *returned, void *overlapped)
 {
 	int k;
 	*returned = 0;

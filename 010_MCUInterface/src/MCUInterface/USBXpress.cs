@@ -70,11 +70,21 @@ namespace MCUInterface
 		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi)]
 		public static extern int SI_Close(uint cyHandle);
     
-		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi)]
-		public static extern int SI_Read(uint cyHandle, ref byte lpBuffer, int dwBytesToRead, ref int lpdwBytesreturned, long lpOverlapped);
+		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi, EntryPoint="SI_Read")]
+		private static extern int SI_ReadNative(uint cyHandle, ref byte lpBuffer, int dwBytesToRead, ref int lpdwBytesreturned, IntPtr lpOverlapped);
+
+		public static int SI_Read(uint cyHandle, ref byte lpBuffer, int dwBytesToRead, ref int lpdwBytesreturned, long lpOverlapped)
+		{
+			return SI_ReadNative(cyHandle, ref lpBuffer, dwBytesToRead, ref lpdwBytesreturned, new IntPtr(lpOverlapped));
+		}
     
-		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi)]
-		public static extern int SI_Write(uint cyHandle, ref byte lpBuffer, int dwBytesToWrite, ref int lpdwBytesWritten, long lpOverlapped);
+		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi, EntryPoint="SI_Write")]
+		private static extern int SI_WriteNative(uint cyHandle, ref byte lpBuffer, int dwBytesToWrite, ref int lpdwBytesWritten, IntPtr lpOverlapped);
+
+		public static int SI_Write(uint cyHandle, ref byte lpBuffer, int dwBytesToWrite, ref int lpdwBytesWritten, long lpOverlapped)
+		{
+			return SI_WriteNative(cyHandle, ref lpBuffer, dwBytesToWrite, ref lpdwBytesWritten, new IntPtr(lpOverlapped));
+		}
     
 		[DllImport( "SiUSBXp.Dll", CharSet=CharSet.Ansi)]
 		public static extern int SI_SetTimeouts(int dwReadTimeout,int dwWriteTimeout);
