@@ -159,8 +159,10 @@ namespace TimeDomainAnalyser
             {
                 throw new Exception("Could not connect to " + CurrentIP);
             }
-            // Models that set no panel here leave uc as it was, so a panel from an earlier
-            // connection can still be in place.
+            // Each connect starts with no panel and a non-FPGA board, so models that set no
+            // panel here are rejected below.
+            uc = null;
+            FenlatoFrameVariables.IsFPGABased = false;
             switch (BoardId)
             {
                 case 4004: BoardModel = "ML4004-PAM"; uc = new UC_PAM(); break;
@@ -215,7 +217,7 @@ namespace TimeDomainAnalyser
                 default:
                     throw new Exception("Unrecognized Board Id: " + BoardId);
             }
-            // Only rejects a board when no panel has been built for it so far.
+            // A board whose case built no panel is rejected.
             if (uc == null)
             {
                 throw new Exception(BoardModel + " is currently not supported through this software");
@@ -386,7 +388,14 @@ namespace TimeDomainAnalyser
                 // The short delay gives the progress bar time to show before the UI thread is
                 // blocked by the work.
                 System.Threading.Thread.Sleep(100);
-                Dispatcher.Invoke(action);
+                try
+                {
+                    Dispatcher.Invoke(action);
+                }
+                catch (Exception exception)
+                {
+                    Dispatcher.Invoke(new Action(() => ShowMessage(exception.Message, Brushes.Red)));
+                }
                 // The hide is queued at ContextIdle so it runs only after pending layout and
                 // render work.
                 Dispatcher.Invoke(new Action(() => { pBar.Visibility = Visibility.Hidden; }), DispatcherPriority.ContextIdle);
