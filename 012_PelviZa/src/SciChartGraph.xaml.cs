@@ -284,7 +284,7 @@ namespace PelviZa
 
             // Periodic colour plots are re-binned on every X range change, so panning shows
             // further repeated periods. The Y limits are always taken from the full data.
-            if (!firstRun && IsPeriodic)
+            if (!firstRun && IsPeriodic && isColorGraded)
             {
                 var xMin = (double)sciChart.XAxes[0].VisibleRange.Min;
                 var xMax = (double)sciChart.XAxes[0].VisibleRange.Max;
@@ -355,14 +355,18 @@ namespace PelviZa
                     XyDataSeries<double, double> ds = new XyDataSeries<double, double>(x.Length);
                     ds.Append(x, y);
                     // Handlers are attached only on the first draw. Clear sets firstRun back to
-                    // true, so a draw after Clear attaches them again.
+                    // true, so a draw after Clear detaches and attaches them again.
                     if (firstRun)
                     {
                         // event to update the graph on zoom and adjust the rendering so that the graph taskes the whole visible area
+                        sciChart.XAxes[0].VisibleRangeChanged -= VisibleRangeChanged;
                         sciChart.XAxes[0].VisibleRangeChanged += VisibleRangeChanged;
 
+                        sciChart.PreviewMouseDown -= SciChartUC_PreviewMouseDown;
                         sciChart.PreviewMouseDown += SciChartUC_PreviewMouseDown;
+                        sciChart.MouseMove -= SciChartUC_MouseMove;
                         sciChart.MouseMove += SciChartUC_MouseMove;
+                        sciChart.PreviewMouseWheel -= OnStopAutoScalingRequestedByGraph;
                         sciChart.PreviewMouseWheel += OnStopAutoScalingRequestedByGraph;
 
                         EnableZoomEvent();
@@ -386,8 +390,9 @@ namespace PelviZa
                             if (sciChart.RenderableSeries[0].GetType() != typeof(FastMountainRenderableSeries))
                             {
                                 sciChart.RenderableSeries.RemoveAt(0);
-                                sciChart.RenderableSeries.Add(new FastMountainRenderableSeries());
+                                sciChart.RenderableSeries.Insert(0, new FastMountainRenderableSeries());
                             }
+                            sciChart.RenderableSeries[0].DataSeries = ds;
                             break;
                         case InitialGraphType.ScatterSeries:
                             if (sciChart.RenderableSeries[0].GetType() != typeof(XyScatterRenderableSeries))
@@ -395,14 +400,14 @@ namespace PelviZa
                                 sciChart.RenderableSeries.RemoveAt(0);
                                 XyScatterRenderableSeries series = new XyScatterRenderableSeries();
                                 series.PointMarker = new EllipsePointMarker() { Width = 2, Height = 2, Visibility = Visibility.Visible };
-                                sciChart.RenderableSeries.Add(series);
+                                sciChart.RenderableSeries.Insert(0, series);
                             }
                             break;
                         case InitialGraphType.LineSeries:
                             if (sciChart.RenderableSeries[0].GetType() != typeof(FastLineRenderableSeries))
                             {
                                 sciChart.RenderableSeries.RemoveAt(0);
-                                sciChart.RenderableSeries.Add(new FastLineRenderableSeries());
+                                sciChart.RenderableSeries.Insert(0, new FastLineRenderableSeries());
                             }
                             break;
                         case InitialGraphType.SmoothedColorDensitySeries:
@@ -441,8 +446,8 @@ namespace PelviZa
                             break;
                     }
                     // Histogram draws leave c null, so they skip the stroke and the stored initial
-                    // limits. Only the series name is updated.
-                    if (initialGraphType != InitialGraphType.Histogram)
+                    // limits; their data is set in the switch. Colour density draws skip it too.
+                    if (initialGraphType != InitialGraphType.Histogram && initialGraphType != InitialGraphType.SmoothedColorDensitySeries)
                     {
                         using (sciChart.SuspendUpdates())
                         {
@@ -507,6 +512,7 @@ namespace PelviZa
                 double rangeY = maxY - minY + 1e-10;
                 double minPeriod = !isPeriodic ? 0 : Math.Floor(minX / period) * period;
                 double maxPeriod = !isPeriodic ? 0 : Math.Ceiling(maxX / period) * period;
+                double dataOffset = !isPeriodic ? 0 : Math.Floor(InitialX.Min() / period) * period;
                 int numPeriods = (!isPeriodic) ? 1 : Convert.ToInt32(Math.Ceiling((maxPeriod - minPeriod) / period));
                 int adjustedPeriod = 1;
                 double[,] grid = new double[V_PARTITIONS, H_PARTITIONS];
@@ -589,11 +595,12 @@ namespace PelviZa
                             int yIndex = (int)((InitialY[i] - minY) * V_PARTITIONS / rangeY);
                             for (int j = 0; j < numPeriods; j++)
                             {
-                                // Each sample is repeated once per period, shifted by minPeriod +
+                                // Each sample is moved back by the whole periods before the data
+                                // start and repeated once per period, shifted by minPeriod +
                                 // period * j, so a view wider than the data shows the pattern
-                                // again. When not periodic, period is 1, minPeriod is 0 and
-                                // numPeriods is 1, so x stays InitialX[i].
-                                double x = minPeriod + period * j + InitialX[i];
+                                // again. When not periodic, period is 1, minPeriod and dataOffset
+                                // are 0 and numPeriods is 1, so x stays InitialX[i].
+                                double x = minPeriod + period * j + InitialX[i] - dataOffset;
                                 if (minX < x && x < maxX)
                                 {
                                     // The strict bounds and the 1e-10 added to rangeX keep the
@@ -865,12 +872,16 @@ namespace PelviZa
                             InitialX = x.ToList();
                             InitialY = y.ToList();
 
+                            sciChart.PreviewMouseDown -= SciChartUC_PreviewMouseDown;
                             sciChart.PreviewMouseDown += SciChartUC_PreviewMouseDown;
+                            sciChart.MouseMove -= SciChartUC_MouseMove;
                             sciChart.MouseMove += SciChartUC_MouseMove;
+                            sciChart.PreviewMouseWheel -= OnStopAutoScalingRequestedByGraph;
                             sciChart.PreviewMouseWheel += OnStopAutoScalingRequestedByGraph;
                             sciChart.XAxes[0].VisibleRange.SetMinMax(x.Min() - xAxisShift, x.Max() + xAxisShift);
                             sciChart.XAxes[0].VisibleRangeLimit = sciChart.XAxes[0].VisibleRange;
                             // event to update the graph on zoom and adjust the rendering so that the graph taskes the whole visible area
+                            sciChart.XAxes[0].VisibleRangeChanged -= VisibleRangeChanged;
                             sciChart.XAxes[0].VisibleRangeChanged += VisibleRangeChanged;
 
                             // The first annotation drawn on an empty chart removes the series in
@@ -1204,6 +1215,7 @@ namespace PelviZa
             zpm.ClipModeX = ClipMode.None;
             zpm.ExecuteOn = ExecuteOn.MouseMiddleButton;
             // A right button press also raises the request to stop autoscaling.
+            sciChart.PreviewMouseRightButtonDown -= OnStopAutoScalingRequestedByGraph;
             sciChart.PreviewMouseRightButtonDown += OnStopAutoScalingRequestedByGraph;
             RubberBandXyZoomModifier rbzm = new RubberBandXyZoomModifier();
             rbzm.IsEnabled = true;          // Or false if you don't want it initially
@@ -1534,7 +1546,7 @@ namespace PelviZa
 
         public void UpdateXHistogram(double minX, double maxX, double minY, double maxY, double markerX1, double markerX2, double markerY1, double markerY2, double[,] grid, ref double stdDeviation, ref double histRange, int xAxisId = 0)
         {
-            Dictionary<double, double> xProb = GenerateHistogram.UpdateXHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, 0);
+            Dictionary<double, double> xProb = GenerateHistogram.UpdateXHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId);
 
             // Update Standard Deviation
             double sum = 0;
@@ -1550,10 +1562,10 @@ namespace PelviZa
             stdDeviation = MathFunctions.Weighted_Std(xProb.Keys.ToList(), xProb.Values.ToList(), sum);
             double minRange = xProb.Keys.Min();
             double maxRange = xProb.Keys.Max();
-            // Bins on the outer keys are ignored when measuring the spread. This needs at least
-            // one nonzero bin strictly inside.
-            double firstNoneZeroIndex = xProb.Where(v => v.Key > minRange && v.Key < maxRange && v.Value != 0).Select(x => x.Key).First();
-            double lastNoneZeroIndex = xProb.Where(v => v.Key > minRange && v.Key < maxRange && v.Value != 0).Select(x => x.Key).Last();
+            // Bins on the outer keys are ignored when measuring the spread. Both are zero if no
+            // bin strictly inside is nonzero.
+            double firstNoneZeroIndex = xProb.Where(v => v.Key > minRange && v.Key < maxRange && v.Value != 0).Select(x => x.Key).FirstOrDefault();
+            double lastNoneZeroIndex = xProb.Where(v => v.Key > minRange && v.Key < maxRange && v.Value != 0).Select(x => x.Key).LastOrDefault();
             histRange = lastNoneZeroIndex - firstNoneZeroIndex;
 
             Draw("XHistogram", xProb.Keys.ToArray(), xProb.Values.ToArray(), InitialGraphType.Histogram);
@@ -1586,7 +1598,7 @@ namespace PelviZa
 
         public void UpdateYHistogram(double minX, double maxX, double minY, double maxY, double markerX1, double markerX2, double markerY1, double markerY2, double[,] grid, int xAxisId = 0)
         {
-            Dictionary<double, double> yProb = GenerateHistogram.UpdateYHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, 0);
+            Dictionary<double, double> yProb = GenerateHistogram.UpdateYHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId);
             // Update the Y distribution and Values
             Draw("YHistogram", yProb.Keys.ToArray(), yProb.Values.ToArray(), InitialGraphType.Histogram);
             // The Y histogram is drawn along the primary X axis, so the axis range takes the
@@ -1789,7 +1801,7 @@ namespace PelviZa
             }
             foreach (var annotationName in annotation)
             {
-                HideAnnotation(annotationName);
+                HideAnnotation(annotationName.EndsWith("Line") ? annotationName.Substring(0, annotationName.Length - 4) : annotationName);
             }
 
             Clear();
@@ -2062,9 +2074,10 @@ namespace PelviZa
                         sciChart.YAxis.VisibleRange.SetMinMax(yMin, yMax);
                     }
                 }
+                AutoscaleRunning = false;
             }));
             // The flag is cleared on the calling thread as soon as the work is queued. The queued
-            // work sets it to true when it runs.
+            // work sets it to true while it runs and clears it again when done.
             AutoscaleRunning = false;
         }
 
