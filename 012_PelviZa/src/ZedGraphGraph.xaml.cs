@@ -371,12 +371,12 @@ namespace PelviZa
 
                     zgPane.YAxis.Scale.Min = Math.Floor(yMin) - rangeIncrement;
                     zgPane.YAxis.Scale.Max = Math.Ceiling(yMax) + rangeIncrement;
-                    // For ranges under 5, rounding gives a step of 0.
-                    zgPane.YAxis.Scale.MajorStep = Math.Round((yMax - yMin) / 10.0);
+                    // The step splits the data range into ten divisions.
+                    zgPane.YAxis.Scale.MajorStep = (yMax - yMin) / 10.0;
 
                     zgPane.XAxis.Scale.Min = xMin;
                     zgPane.XAxis.Scale.Max = xMax;
-                    zgPane.XAxis.Scale.MajorStep = Math.Round((xMax - xMin) / 10);
+                    zgPane.XAxis.Scale.MajorStep = (xMax - xMin) / 10;
                 }
             }
 
@@ -503,9 +503,9 @@ namespace PelviZa
                 object nearestCurve;
                 int selectedIndex;
                 zgPane.FindNearestObject(pointToCompare, g, out nearestCurve, out selectedIndex);
-                // The Cast throws if any curve in the list is not a LineItem, for example a bar
-                // added by AddAnnotation.
-                var requiredCurve = zgPane.CurveList.Cast<LineItem>().Where(d => d == nearestCurve).FirstOrDefault();
+                // Curves that are not a LineItem, for example a bar added by AddAnnotation, are
+                // skipped.
+                var requiredCurve = zgPane.CurveList.OfType<LineItem>().Where(d => d == nearestCurve).FirstOrDefault();
 
                 // SelectedCurve is replaced on every click, so clicking empty space clears the
                 // selection. Subscribers are notified in both cases.
@@ -1160,9 +1160,8 @@ namespace PelviZa
         public void UpdateXHistogram(double minX, double maxX, double minY, double maxY, double markerX1, double markerX2, double markerY1, double markerY2, double[,] grid, ref double stdDeviation, ref double histRange, int xAxisId = 0)
         {
 
-            // The xAxisId = 0 in the argument list is an assignment, so 0 is always passed
-            // regardless of the caller's value.
-            var updatedHistogram = GenerateHistogram.UpdateXHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId = 0);
+            // The caller's axis id is passed on to the histogram generator.
+            var updatedHistogram = GenerateHistogram.UpdateXHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId);
 
             double gridTotal = 0.0;
             for (int i = 0; i < grid.GetLength(0); i++)
@@ -1180,14 +1179,14 @@ namespace PelviZa
             double minRange = updatedHistogram.Keys.Min();
             double maxRange = updatedHistogram.Keys.Max();
             // The first and last non-empty bins strictly inside the outer keys give the spread.
-            // First and Last throw if no inner bin is non-zero, for example with fewer than three
+            // Both are zero if no inner bin is non-zero, for example with fewer than three
             // bins.
             double min = (from v in updatedHistogram
                           where v.Key > minRange && v.Key < maxRange && v.Value != 0
-                          select v.Key).First();
+                          select v.Key).FirstOrDefault();
             double max = (from v in updatedHistogram
                           where v.Key > minRange && v.Key < maxRange && v.Value != 0
-                          select v.Key).Last();
+                          select v.Key).LastOrDefault();
             histRange = max - min;
 
             Draw("XHistogram", updatedHistogram.Keys.ToArray(), updatedHistogram.Values.ToArray(), InitialGraphType.Histogram, null);
@@ -1208,7 +1207,7 @@ namespace PelviZa
 
         public void UpdateYHistogram(double minX, double maxX, double minY, double maxY, double markerX1, double markerX2, double markerY1, double markerY2, double[,] grid, int xAxisId = 0)
         {
-            var updatedHistogram = GenerateHistogram.UpdateYHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId = 0);
+            var updatedHistogram = GenerateHistogram.UpdateYHistogram(minX, maxX, minY, maxY, markerX1, markerX2, markerY1, markerY2, grid, xAxisId);
 
             Draw("YHistogram", updatedHistogram.Keys.ToArray(), updatedHistogram.Values.ToArray(), InitialGraphType.Histogram, null);
             zedGraph.MasterPane.PaneList[0].XAxis.Scale.Min = markerY1;
