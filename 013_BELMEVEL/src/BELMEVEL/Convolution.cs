@@ -93,7 +93,7 @@ namespace BELMEVEL
                 }
             }
             FFT_IFFT.Inverse(pf, true);
-            double[,] output = new double[sizeN, signalLength];
+            double[,] output = new double[pattern.GetLength(0), signalLength];
             for (int i = 0; i < pattern.GetLength(0); ++i)
                 for (int j = 0; j < signalLength; ++j)
                 {
