@@ -163,9 +163,9 @@ namespace BELMEVEL
             int maxWindowSumIdx = 0;
 
             int n = impulseResponse.Count();
-            // Integer division truncates. If windowPercentage * n is below 100, windowWidth is 0
-            // and the window sums stay at zero.
-            int windowWidth = ((windowPercentage * n) / 100);
+            // Integer division truncates. If windowPercentage * n is below 100, windowWidth is
+            // raised to one sample.
+            int windowWidth = Math.Max(1, (windowPercentage * n) / 100);
             // Integer arithmetic: for n = 1000 the guard band is 300 samples.
             int guardBand = ((30 * n) / 100); // 30% of the response kept between the pulse window and the remnant window
 
@@ -196,8 +196,8 @@ namespace BELMEVEL
                 {
                     // Before a new strongest window takes over, the previous strongest one is
                     // demoted to remnant candidate, but only if it lies more than guardBand
-                    // samples away from the current remnant index in both circular directions.
-                    if (Math.Abs(maxVal) > maxWindowSum && ((maxWindowSumIdx - maxIdx + n) % n) > guardBand && ((maxIdx - maxWindowSumIdx + n) % n) > guardBand)
+                    // samples away from the new peak index in both circular directions.
+                    if (Math.Abs(maxVal) > maxWindowSum && ((i - maxIdx + n) % n) > guardBand && ((maxIdx - i + n) % n) > guardBand)
                     {
                         maxWindowSum = Math.Abs(maxVal);
                         maxWindowSumIdx = maxIdx;
@@ -208,7 +208,7 @@ namespace BELMEVEL
                     maxVal = windowSumNotImpResp * (ctrlSum < 0 ? -1 : 1);
                     maxIdx = i;
                 }
-                else if (windowSumNotImpResp > maxWindowSum && i - maxWindowSumIdx > guardBand)
+                else if (windowSumNotImpResp > maxWindowSum && ((i - maxIdx + n) % n) > guardBand && ((maxIdx - i + n) % n) > guardBand)
                 {
                     maxWindowSum = windowSumNotImpResp;
                     maxWindowSumIdx = i;
