@@ -108,11 +108,11 @@ namespace BELMEVEL.Filters
             // Scale cancels once the sum is normalized, so the kernel always sums to 1.
             double scale = 1 / ((2 * (Math.PI)) * Math.Pow(weight, 2));
 
-            // An even length goes from -half to +half, which is length+1 values, and runs past the
-            // end of the array.
-            for (int x = -half; x <= half; x++)
+            // An even length goes from -half to half-1, which is length values, so the centre sits
+            // one step off the middle.
+            for (int x = -half; x < length - half; x++)
             {
-                for (int y = -half; y <= half; y++)
+                for (int y = -half; y < length - half; y++)
                 {
                     exponent = ((y * y) + (x * x)) / (2 * (weight * weight));
                     coefficients[x + half, y + half] = scale * Math.Exp(-1 * exponent);
