@@ -39,8 +39,8 @@ namespace IxvaVia {
 
             // Sum the data into the colums
             for (int i = 0; i < x.Length; ++i) {
-                var col = (int)Math.Floor((x[i] - minX) * Ncolumns / xRange);
-                var row = (int)Math.Floor((y[i] - minY) * Nrows / yRange);
+                var col = Math.Min((int)Math.Floor((x[i] - minX) * Ncolumns / xRange), Ncolumns - 1);
+                var row = Math.Min((int)Math.Floor((y[i] - minY) * Nrows / yRange), Nrows - 1);
 
                 ++density[col, row];
             }
@@ -58,8 +58,8 @@ namespace IxvaVia {
             var points = (PointPairList)curveItem.Points;
 
             for (int i = 0; i < points.Count; ++i) {
-                var col = (int)Math.Floor((points[i].X - minX) * Ncolumns / xRange);
-                var row = (int)Math.Floor((points[i].Y - minY) * Nrows / yRange);
+                var col = Math.Min((int)Math.Floor((points[i].X - minX) * Ncolumns / xRange), Ncolumns - 1);
+                var row = Math.Min((int)Math.Floor((points[i].Y - minY) * Nrows / yRange), Nrows - 1);
 
                 points[i].Z = data[col, row];
             }
