@@ -728,11 +728,10 @@ namespace fenriNo
         public bool GetEEPROMValues(UInt32 Address, ref UInt16 Data)
         {
             Data = 0;
-            // The native result is not passed on, and this method always returns true. Data is set
-            // to 0 first so that a read that does not write it leaves a known value instead of
-            // whatever the caller passed in.
-            apiReadEEPROMAddress(this.classInstance, Address, ref Data);
-            return true;
+            // The native result is passed on to the caller. Data is set to 0 first so that a
+            // read that does not write it leaves a known value instead of whatever the caller
+            // passed in.
+            return apiReadEEPROMAddress(this.classInstance, Address, ref Data);
         }
    
 
@@ -744,10 +743,8 @@ namespace fenriNo
         /// <returns></returns>
         public bool WriteEEPROMAddress(UInt32 Address, UInt16 Data)
         {
-            // The native result is not passed on, and this method always returns true whatever the
-            // write did.
-            apiWriteEEPROMAddress(this.classInstance, Address, Data);
-            return true;
+            // The native result is passed on, so the caller learns whether the write succeeded.
+            return apiWriteEEPROMAddress(this.classInstance, Address, Data);
         }       
 
         #endregion        
