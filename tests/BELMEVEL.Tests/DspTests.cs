@@ -57,6 +57,7 @@ public class DspTests
         Assert.Equal(3, smoothed[1, 2], 4);
         Assert.Equal(1, smoothed[3, 5], 4);
         Assert.Equal(0, smoothed[0, 0], 4);
+        Assert.Equal(4, smoothed.GetLength(0));
     }
 
     [Fact]
@@ -90,6 +91,7 @@ public class DspTests
         Assert.Equal(1, kernel.Cast<double>().Sum(), 9);
         Assert.Equal(kernel[0, 1], kernel[1, 0]);
         Assert.True(kernel[2, 2] > kernel[1, 2]);
+        Assert.Equal(1, GaussianFilter.GetGaussianFilter2D(4, 1.0).Cast<double>().Sum(), 9);
 
         var pulse = DSP_Helpers.GetGaussianFilter(64, 1e-12, 50e9);
         Assert.Equal(pulse.Max(), pulse[0], 6);
@@ -124,6 +126,10 @@ public class DspTests
         Assert.Equal(10.0 / 0.02 + 1.9 / 0.02, DSP_Helpers.GetImpulseResponseValidationRatio(response), 6);
         var centred = Enumerable.Range(0, 200).Select(i => i >= 50 && i < 60 ? 1.0 : (i % 7) * 0.01).ToList();
         Assert.True(DSP_Helpers.GetImpulseResponseValidationRatio(centred, 5) > 100);
+        // a pulse late in the response, and a response too short for a 1 % window
+        var late = Enumerable.Range(0, 200).Select(i => i >= 150 && i < 160 ? 1.0 : 0.01).ToList();
+        Assert.Equal(1e4, DSP_Helpers.GetImpulseResponseValidationRatio(late, 5), 6);
+        Assert.Equal(1 / 0.0036, DSP_Helpers.GetImpulseResponseValidationRatio(centred.Take(99).ToList(), 1), 6);
     }
 
     [Fact]

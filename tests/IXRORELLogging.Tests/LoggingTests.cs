@@ -46,6 +46,18 @@ public class LoggingTests
         string log = File.ReadAllText(Logger.GetTodaysLogFile());
         Assert.Contains("outer " + id + ", time taken: ", log);
         Assert.Contains(Environment.NewLine + "    inner " + id + ", time taken: ", log);
+
+        // a flush inside an open scope keeps that scope's line for its own close
+        using (Logger.LogExecutionTime("outer " + id))
+        {
+            using (Logger.LogExecutionTime("first " + id))
+            using (Logger.LogExecutionTime("done " + id)) { }
+            using (Logger.LogExecutionTime("open " + id))
+            using (Logger.LogExecutionTime("busy " + id))
+                for (int i = 0; i < 200; i++)
+                    using (Logger.LogExecutionTime("step " + i)) { }
+        }
+        Assert.Contains(Environment.NewLine + "    open " + id + ", time taken: ", File.ReadAllText(Logger.GetTodaysLogFile()));
     }
 
     [Fact]

@@ -59,6 +59,9 @@ public class GraphDataTests
         var colored = Curves.AddColorGradedCurve(pane, "density", x, y, ref axisChange);
         Assert.Equal(FillType.GradientByZ, colored.Symbol.Fill.Type);
         Assert.True(colored.Points[0].Z > colored.Points[99].Z);
+        // values so large that the range padding is lost still bin inside the grid
+        var far = Curves.AddColorGradedCurve(pane, "far", x.Select(v => 1e7 + v * 1e6).ToArray(), y.Select(v => 1e7 + v * 1e6).ToArray(), ref axisChange);
+        Assert.Equal(colored.Points[99].Z, far.Points[99].Z);
         Assert.Equal("MAX X", "max_x".IgnoreCase_Underscores());
     }
 }

@@ -66,5 +66,9 @@ public class ClockLibraryTests
         Assert.Equal(new long[] { plan.N1_HS, plan.NC1_LS, plan.N2_HS, plan.N2_LS, plan.N31 }, div);
         double fout = 156.25e6 * div[2] * div[3] / (div[0] * div[1] * div[4]);
         Assert.InRange(Math.Abs(fout / 625000025 - 1), 1e-12, 1e-6);
+
+        // no plan at all for a clock above the chip's outputs: no registers, NaN
+        Assert.True(double.IsNaN(new SI5326().CalculateClockOut(156.25, 0, 5000.000025, ref addresses, ref data)));
+        Assert.Empty(addresses);
     }
 }
