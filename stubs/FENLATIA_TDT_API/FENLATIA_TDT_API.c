@@ -1,6 +1,6 @@
 /*
  * Stand-in for FENLATIA_TDT_API.dll, the driver of the TDR/TDT, DSO and BER instrument that
- * 006_FENLATIAWrapper calls. No instrument is reachable here: this library plays one. It connects
+ * FENLATIAWrapper calls. No instrument is reachable here: this library plays one. It connects
  * only to an address of this machine (or "DEMO") and sends nothing on the network, keeps a register
  * file and the settings of every configure call per instance, and computes its measurements from
  * those settings and a fixed device under test: per channel a short line of 44..56 ohm between

@@ -1,5 +1,5 @@
 /* Stand-in for MLBert_API.dll, the driver of a 4-lane BERT board, which can't be had here.
- * Built by the build (NativeStub in 015_fenriNo/fenriNo.csproj) as libMLBert_API.dll.so, the name
+ * Built by the build (NativeStub in fenriNo/fenriNo.csproj) as libMLBert_API.dll.so, the name
  * Mono probes for [DllImport("MLBert_API.dll")]. Only the entry points that fenriNo's program calls.
  * The board: it connects to an address of this machine, reports the board id set in the environment
  * variable MLBERT_BOARD_ID (default 4039), keeps every setting written to it, loads the clock file

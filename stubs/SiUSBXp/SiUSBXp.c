@@ -1,6 +1,6 @@
 /*
  * Stand-in for SiUSBXp.Dll, the USBXpress driver of the clock evaluation board's USB MCU
- * (010_MCUInterface/src/MCUInterface/USBXpress.cs). It exports the SI_ functions of that file
+ * (MCUInterface/src/MCUInterface/USBXpress.cs). It exports the SI_ functions of that file
  * that the project calls and plays the board's MCU for the packet protocol of F32xMCUCommunication.cs:
  * every SI_Write is one command packet, whose reply (status byte 0 first) waits in the
  * receive queue for SI_Read.
@@ -18,7 +18,7 @@
  *   0x80 microcode  [80] -> [0, major, minor (two BCD digits)]
  * A slave address that no device answers, an unknown port, mode, command or opcode give a
  * nonzero status byte. What the board holds is set in board_init() below.
- * Built by the build (NativeStub item of 010_MCUInterface/MCUInterface.csproj) as libSiUSBXp.Dll.so,
+ * Built by the build (NativeStub item of MCUInterface/MCUInterface.csproj) as libSiUSBXp.Dll.so,
  * the name Mono probes for the DllImport "SiUSBXp.Dll".
  */
 #include <stdio.h>
