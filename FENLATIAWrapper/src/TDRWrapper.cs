@@ -292,7 +292,7 @@ namespace FENLATIA.Wrapper
             {
                 // The sensor number goes in the Index argument, truncated to ushort. A failed read
                 // also returns 0, so 0 cannot be told apart from a real reading of 0.
-                if (AccessBoardRegister(_instance, 0, (ushort)sensorNumber, (ushort)E_DVT.ML4016_TempSense, ref res))
+                if (AccessBoardRegister(_instance, (ushort)Operation.Read, (ushort)sensorNumber, (ushort)E_DVT.ML4016_TempSense, ref res))
                 {
                     return res;
                 }
@@ -308,7 +308,7 @@ namespace FENLATIA.Wrapper
             {
                 // LOS_Clk only says whether the Clock_Status register could be read. It says
                 // nothing about the clock itself.
-                if (AccessBoardRegister(_instance, 0, (ushort)0x0002, (ushort)E_Clock.Clock_Status, ref Data))
+                if (AccessBoardRegister(_instance, (ushort)Operation.Read, 0x0002, (ushort)E_Clock.Clock_Status, ref Data))
                 {
                     LOS_Clk = true;
                     // LOL_SiLab comes from bit 0 of Clock_Status alone. The other bits are
@@ -329,7 +329,7 @@ namespace FENLATIA.Wrapper
             ushort revisionNumber = 0;
             lock (ConnectionLockMonitor)
             {
-                if (AccessBoardRegister(_instance, 0, 0, (ushort)E_DVT.Board_ID, ref ret))
+                if (AccessBoardRegister(_instance, (ushort)Operation.Read, 0, (ushort)E_DVT.Board_ID, ref ret))
                 {
                     // A raw Board_ID below 10000 is taken as the board id directly and marks the
                     // board as using the new SiLab.
@@ -347,7 +347,7 @@ namespace FENLATIA.Wrapper
                     // The success of the model-number read is not checked. If it fails,
                     // board_Model_Number is set to whatever revisionNumber holds, which starts at
                     // 0.
-                    AccessBoardRegister(_instance, 0, 0, (ushort)E_DVT.Model_Number, ref revisionNumber);
+                    AccessBoardRegister(_instance, (ushort)Operation.Read, 0, (ushort)E_DVT.Model_Number, ref revisionNumber);
                     board_Model_Number = revisionNumber;
                 }
                 else
@@ -365,7 +365,7 @@ namespace FENLATIA.Wrapper
             ushort Data = 0;
             lock (ConnectionLockMonitor)
             {
-                if (AccessBoardRegister(_instance, 0, 0, (ushort)E_DVT.DevFirmware_REv, ref Data))
+                if (AccessBoardRegister(_instance, (ushort)Operation.Read, 0, (ushort)E_DVT.DevFirmware_REv, ref Data))
                 {
                     // The register holds the firmware revision in tenths. For example, 23 becomes
                     // 2.3. A failed read returns 0.
@@ -404,7 +404,7 @@ namespace FENLATIA.Wrapper
             {
                 // This write sets which daughter-card register the following access to register 33
                 // targets.
-                AccessBoardRegister(_instance, 0x1, 0, 32, ref address); // Set to read/write last register address
+                AccessBoardRegister(_instance, (ushort)Operation.Write, 0, 32, ref address); // Set to read/write last register address
                 AccessBoardRegister(_instance, (ushort)op, 0, 33, ref data);
             }
         }
