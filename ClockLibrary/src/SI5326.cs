@@ -33,10 +33,10 @@ namespace ClockLibrary
                                                ref List<string> siData)
         {
             // Calculate Ratio Multiplier
-            decimal nud_ClockOut = (decimal)Convert.ToDouble(output);
-            // Routing through double means the decimal can carry binary rounding noise; the
+            decimal nud_ClockOut = (decimal)output;
+            // Converting from double means the decimal can carry binary rounding noise; the
             // rounding in CalculateRatio absorbs it.
-            decimal nud_ClockInput = (decimal)Convert.ToDouble(input);
+            decimal nud_ClockInput = (decimal)input;
             decimal nud_Numerator = 0;
             // Denominator starts at 1 so it never holds zero before CalculateRatio overwrites it.
             decimal nud_Denominator = 1;
@@ -85,10 +85,10 @@ namespace ClockLibrary
                 // Runs exactly once, filling arr from the first plan only.
                 for (int i = 0; i < 1; i++)
                 {
-                    arr[0] = ((int)(i + 1)).ToString().PadLeft(6, ' ');
+                    arr[0] = (i + 1).ToString().PadLeft(6, ' ');
                     arr[1] = ((double)(0)).ToString("f6").PadLeft(12, ' ');
                     arr[2] = ((int)(0));
-                    arr[3] = ((double)(Convert.ToDouble(FPL_Mult.Item(i).f3) / 1000)).ToString("f3").PadLeft(9, ' ');
+                    arr[3] = (Convert.ToDouble(FPL_Mult.Item(i).f3) / 1000).ToString("f3").PadLeft(9, ' ');
                     arr[4] = (FPL_Mult.Item(i).N1.ToString()).PadLeft(7, ' ');
                     arr[5] = (FPL_Mult.Item(i).N2.ToString()).PadLeft(9, ' ');
                     arr[6] = (FPL_Mult.Item(i).N31.ToString()).PadLeft(7, ' ');
@@ -120,7 +120,7 @@ namespace ClockLibrary
                 FrequencyPlanInexact FPInexact = new FrequencyPlanInexact();
                 // This limit is static and applies to every FrequencyPlanInexact in the process,
                 // not just this instance.
-                FrequencyPlanInexact.MAXIMUM_FOUT_ERROR_PPM = Convert.ToDouble(1);
+                FrequencyPlanInexact.MAXIMUM_FOUT_ERROR_PPM = 1;
                 // An empty inexact list means no plan exists; the register lists are cleared and
                 // NaN is returned.
                 FrequencyPlanListInexact FPLI_Inexact = FPInexact.GetFrequencyPlans((long)(nud_ClockInput * 1000000), (Int64)nud_Numerator, (Int64)nud_Denominator);
@@ -148,7 +148,7 @@ namespace ClockLibrary
                     (uint)FPLI_Inexact.Item(0).N31);
                 // The achieved frequency is returned in MHz and may differ from the request by up
                 // to the ppm limit.
-                return((double)(Convert.ToDouble(FPLI_Inexact.Item(0).foutUser) / 1e6));
+                return Convert.ToDouble(FPLI_Inexact.Item(0).foutUser) / 1e6;
             }
         }
 
