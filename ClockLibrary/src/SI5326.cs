@@ -87,7 +87,7 @@ namespace ClockLibrary
                 {
                     arr[0] = (i + 1).ToString().PadLeft(6, ' ');
                     arr[1] = ((double)(0)).ToString("f6").PadLeft(12, ' ');
-                    arr[2] = ((int)(0));
+                    arr[2] = 0;
                     arr[3] = (Convert.ToDouble(FPL_Mult.Item(i).f3) / 1000).ToString("f3").PadLeft(9, ' ');
                     arr[4] = (FPL_Mult.Item(i).N1.ToString()).PadLeft(7, ' ');
                     arr[5] = (FPL_Mult.Item(i).N2.ToString()).PadLeft(9, ' ');

@@ -66,7 +66,7 @@ namespace MCUInterface
 		public F32xMCUCommunication() 
 		{
 			// 255 marks no device opened yet, and Close skips SI_Close for this value.
-			_handle = Convert.ToUInt32(255);
+			_handle = 255;
 			_opened = false;
 			_mode = CommunicationModeType.SingleWire;
 		}
@@ -567,7 +567,7 @@ namespace MCUInterface
 		{
 			// SI_Close is called only for a handle obtained from SI_Open. _opened is cleared
 			// either way.
-			if (_handle != uint.MaxValue && _handle != Convert.ToUInt32(255)) 
+			if (_handle != uint.MaxValue && _handle != 255) 
 				USBXpress.SI_Close(_handle);
        
 			_opened = false;
