@@ -158,7 +158,7 @@ namespace ClockLibrary
         /// </summary>
         public void Si5326DataCalculation(ref List<int> siAddress,
                                                List<string> siData,
-                                               double clockIn, double clockOunt,
+                                               double clockIn, double clockOut,
                                                string ByPassReg, string autoSelReg, string cKSelPin, int cKSelReg, string SFOut1Reg, string SFOut2Reg, string bandwidthSelect, int N1HS, uint NC1LS, int N2HS, uint N2LS, uint N31)
         {
             // The registers hold the dividers minus an offset: the high-speed dividers minus 4 and
