@@ -192,12 +192,14 @@ namespace BELMEVEL
                 windowSumNotImpResp += (Math.Pow(impulseResponse[(i + windowWidth - 1) % n], 2));
                 ctrlSum += (impulseResponse[(i + windowWidth - 1) % n]);
 
+                // A window counts as remnant only if it lies more than guardBand samples from the
+                // peak window in both circular directions.
+                bool farFromPeak = ((i - maxIdx + n) % n) > guardBand && ((maxIdx - i + n) % n) > guardBand;
                 if (windowSumNotImpResp > Math.Abs(maxVal))
                 {
                     // Before a new strongest window takes over, the previous strongest one is
-                    // demoted to remnant candidate, but only if it lies more than guardBand
-                    // samples away from the new peak index in both circular directions.
-                    if (Math.Abs(maxVal) > maxWindowSum && ((i - maxIdx + n) % n) > guardBand && ((maxIdx - i + n) % n) > guardBand)
+                    // demoted to remnant candidate, but only if it is far from the new peak.
+                    if (Math.Abs(maxVal) > maxWindowSum && farFromPeak)
                     {
                         maxWindowSum = Math.Abs(maxVal);
                         maxWindowSumIdx = maxIdx;
@@ -208,7 +210,7 @@ namespace BELMEVEL
                     maxVal = windowSumNotImpResp * (ctrlSum < 0 ? -1 : 1);
                     maxIdx = i;
                 }
-                else if (windowSumNotImpResp > maxWindowSum && ((i - maxIdx + n) % n) > guardBand && ((maxIdx - i + n) % n) > guardBand)
+                else if (windowSumNotImpResp > maxWindowSum && farFromPeak)
                 {
                     maxWindowSum = windowSumNotImpResp;
                     maxWindowSumIdx = i;
