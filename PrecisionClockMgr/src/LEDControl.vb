@@ -115,7 +115,7 @@ Public Class LEDControl
         End Get
         Set(ByVal value As Boolean)
             lblLEDText.Enabled = value
-            pbxLed.Visible = value
+            pbxLed.Enabled = value
         End Set
     End Property
 
