@@ -27,12 +27,15 @@ Partial Public Class ctlCkinWithRateAndFsout
     Dim _inputFreqHz, _fsOut As Long
     Public Sub SetFsout(ByVal fsout As Long)
         _fsOut = fsout
-        ' Resets the input to the output frequency, as if the rate were 1, whatever rate is
-        ' selected.
+        ' Sets the input to the selected rate times the output frequency (rate 1 if none is
+        ' selected).
         Me._inputFreqHz = Me._fsOut
+        If Me.cbxCkinrate.SelectedItem IsNot Nothing Then
+            Me._inputFreqHz = CLng(Me.cbxCkinrate.SelectedItem) * Me._fsOut
+        End If
         ' For example, 12288000 Hz shows as "12.288000".
         Me.tbxFsout.Text = (fsout / 1000000).ToString("f6")
-        Me.tbxCkin.Text = Me.tbxFsout.Text
+        Me.tbxCkin.Text = (Me._inputFreqHz / 1000000).ToString("f6")
     End Sub
     Public Sub SetChannel(ByVal channel As Byte)
         Me.lblCkinrate.Text = "CLKIN" & channel.ToString & "RATE"
