@@ -43,9 +43,12 @@ Partial Public Class ctlComboBox
             Return Me.ComboBox1.SelectedIndex
         End Get
         Set(ByVal Value As Integer)
-            Me.ComboBox1.SelectedIndex = Value
             ' Raised on every assignment, even when the index is unchanged.
-            RaiseEvent Selected_Index_Changed()
+            If Me.ComboBox1.SelectedIndex <> Value Then
+                Me.ComboBox1.SelectedIndex = Value
+            Else
+                RaiseEvent Selected_Index_Changed()
+            End If
         End Set
     End Property
 
