@@ -18,7 +18,7 @@ Partial Public Class ctlN3WithMath
         N34
     End Enum
 
-    Private _f3Frequency As Int64
+    Private _f3Frequency As Int64 = 16000
     Private _ckinFrequency As Int64
     Private _ckinName As String
     Private _N3Name As String
@@ -132,9 +132,8 @@ Partial Public Class ctlN3WithMath
 #Region " Private Properties, Methods, Events "
 
     Private Sub ctlRatioWithMath_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Starts f3 at 16000 Hz so both boxes show a value on first display. Any F3_Hz set before
-        ' Load is replaced here.
-        Me._f3Frequency = 16000
+        ' f3 starts at 16000 Hz so both boxes show a value on first display. Any F3_Hz set before
+        ' Load is kept.
         UpdateLabels()
         ChangeCkinFreq()
     End Sub
