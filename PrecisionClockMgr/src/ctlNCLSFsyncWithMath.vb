@@ -4,7 +4,7 @@ Public Class ctlNCLSFsyncWithMath
     Inherits System.Windows.Forms.UserControl
     Dim _ckout2 As Int64
     Dim _LS As Integer = 1
-    Dim _fout As Integer
+    Dim _fout As Int64
 
 #Region " Windows Form Designer generated code "
 
@@ -82,12 +82,12 @@ Public Class ctlNCLSFsyncWithMath
     End Sub
 
     Private Sub ChangeCkoutFreq()
-        ' Odd values other than 1 are stepped up to the next even value. Changing Value raises
-        ' ValueChanged, which runs this method again with the even value, so returning here leaves
-        ' the display update to that call.
+        ' Odd values other than 1 are stepped up to the next even value, or down at the maximum.
+        ' Changing Value raises ValueChanged, which runs this method again with the even value, so
+        ' returning here leaves the display update to that call.
         If Not (nudNC_LS.Value = 1) And Not (nudNC_LS.Value Mod 2 = 0) Then
             If nudNC_LS.Value + 1 > nudNC_LS.Maximum Then
-                nudNC_LS.Value = nudNC_LS.Maximum
+                nudNC_LS.Value = nudNC_LS.Maximum - 1
             Else
                 nudNC_LS.Value += 1
             End If
