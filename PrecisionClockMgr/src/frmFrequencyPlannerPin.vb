@@ -189,8 +189,11 @@ Public Class frmFrequencyPlannerPin
             index = lbxOutputFreqs.Items.Add(CType(_freqPlans(i), FrequencyPlanner.FrequencyPlanValuesPin).fout / 1000000)
             index.ToString("f6")
         Next
-        ' This assumes at least one plan exists for the chosen input. On an empty list the ListBox
-        ' throws here.
+        ' No plan for the chosen input leaves the user on the input step with a message.
+        If lbxOutputFreqs.Items.Count = 0 Then
+            MessageBox.Show(NO_ANSWER, FORM_TITLE)
+            Exit Sub
+        End If
         lbxOutputFreqs.SelectedIndex = 0
 
         lblCurrentOptions.Text = "Frequency Type = " & _freqType.ToString & ControlChars.CrLf & _
@@ -203,6 +206,9 @@ Public Class frmFrequencyPlannerPin
 
     Private Sub btnNextOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNextOut.Click
         rtbAnswer.Text = ""
+        btnOk.Enabled = False
+        _bwAnswer = Nothing
+        _div34Answer = Nothing
 
         ' Give the user answers
         _planAnswer = CType(_freqPlans(lbxOutputFreqs.SelectedIndex), FrequencyPlanner.FrequencyPlanValuesPin)
