@@ -111,9 +111,11 @@ Public Class GlueTests
         Assert.Equal(&H72, Chip(2))
     End Sub
 
-    <Fact>
-    Public Sub WritesAllSettingsMadeInSimulationToTheBoard()
-        Dim g As Glue = NewBoard(ChipTypeOption.LMK04828H, EEPROM.EVBType.X7A_LVPECL)
+    <Theory>
+    <InlineData(ChipTypeOption.LMK04828H, EEPROM.EVBType.X7A_LVPECL)>
+    <InlineData(ChipTypeOption.LMK04834, EEPROM.EVBType.X1A_PLL_EXTENDED)>
+    Public Sub WritesAllSettingsMadeInSimulationToTheBoard(ByVal chipType As ChipTypeOption, ByVal evbType As EEPROM.EVBType)
+        Dim g As Glue = NewBoard(chipType, evbType)
         g.CheckEVBConnectivity(serial)
         g.Open(False, True)
         Assert.False(g.Connected)

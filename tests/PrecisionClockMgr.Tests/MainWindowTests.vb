@@ -144,6 +144,7 @@ Public Class MainWindowTests
     <Fact> Public Sub FrameSyncPlanSetsTheInputRatesAndIsReadBackWithFrameSync()
         UI.Run(Sub()
                    Using m As frmMain = OpenMain("LMK04828H", False)
+                       Dim fin3 As Long
                        Plan(m,
                            Sub(d)
                                UI.Find(Of CheckBox)(d, "cbxEnableFSYNC").Checked = True
@@ -152,7 +153,17 @@ Public Class MainWindowTests
                            End Sub,
                            Sub(d) UI.Click(d, "btnNextInputs"),
                            Sub(d) UI.Click(d, "btnNextOutputs"),
-                           Sub(d) UI.Click(d, "btnNextCkinrate"),
+                           Sub(d)
+                               UI.Find(Of ComboBox)(UI.Find(Of ctlCkinWithRateAndFsout)(d, "ckinrate3"), "cbxCkinrate").SelectedIndex = 3
+                               fin3 = UI.Find(Of ctlCkinWithRateAndFsout)(d, "ckinrate3").CalculatedInputFrequency
+                               UI.Click(d, "btnBackCkinrate")
+                           End Sub,
+                           Sub(d) UI.Click(d, "btnNextOutputs"),
+                           Sub(d)
+                               ' the rate chosen before going back still counts
+                               Assert.Equal(fin3, UI.Find(Of ctlCkinWithRateAndFsout)(d, "ckinrate3").CalculatedInputFrequency)
+                               UI.Click(d, "btnNextCkinrate")
+                           End Sub,
                            Sub(d)
                                Assert.Contains("CK_CONFIG = 1", Answer(d))
                                UI.Click(d, "btnOk")
