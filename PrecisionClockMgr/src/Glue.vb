@@ -637,11 +637,8 @@ ByVal allowException As Boolean) As String
     Public Sub WriteAllSettings()
         dutPin.WriteAllPins()
 
-        ' Pins are always written first. The register map follows only for these seven chip types.
-        If chipType = ChipTypeOption.LMK04816 Or chipType = ChipTypeOption.LMK04828 Or _
-        chipType = ChipTypeOption.LMK04828B Or chipType = ChipTypeOption.LMK04834 _
-        Or chipType = ChipTypeOption.LMK04832B _
-        Or chipType = ChipTypeOption.LMK04828H Or chipType = ChipTypeOption.LMK04832 Then
+        ' Pins are always written first. The register map follows only for register chips.
+        If hasRegisters Then
             dut.WriteAllRegisters()
         End If
     End Sub
