@@ -27,15 +27,16 @@ Partial Public Class ctlCkinWithRateAndFsout
     Dim _inputFreqHz, _fsOut As Long
     Public Sub SetFsout(ByVal fsout As Long)
         _fsOut = fsout
-        ' Sets the input to the selected rate times the output frequency (rate 1 if none is
-        ' selected).
-        Me._inputFreqHz = Me._fsOut
-        If Me.cbxCkinrate.SelectedItem IsNot Nothing Then
-            Me._inputFreqHz = CLng(Me.cbxCkinrate.SelectedItem) * Me._fsOut
-        End If
         ' For example, 12288000 Hz shows as "12.288000".
         Me.tbxFsout.Text = (fsout / 1000000).ToString("f6")
-        Me.tbxCkin.Text = (Me._inputFreqHz / 1000000).ToString("f6")
+        ' The input is the selected rate times the output frequency, or the output frequency
+        ' itself while no rate is selected.
+        If Me.cbxCkinrate.SelectedItem Is Nothing Then
+            Me._inputFreqHz = Me._fsOut
+            Me.tbxCkin.Text = Me.tbxFsout.Text
+        Else
+            cbxCkinrate_SelectedIndexChanged(Me.cbxCkinrate, EventArgs.Empty)
+        End If
     End Sub
     Public Sub SetChannel(ByVal channel As Byte)
         Me.lblCkinrate.Text = "CLKIN" & channel.ToString & "RATE"
