@@ -69,6 +69,10 @@ public class DspTests
         Convolution.AlignSignals(reference.Length, reference, ref delayed, ref shift);
         Assert.Equal(3, shift);
         for (int i = 0; i < reference.Length; i++) Assert.Equal(reference[i], delayed[i]);
+        // a repeat call on the aligned signal keeps it, and the shift counts from the original
+        Convolution.AlignSignals(reference.Length, reference, ref delayed, ref shift);
+        Assert.Equal(3, shift);
+        for (int i = 0; i < reference.Length; i++) Assert.Equal(reference[i], delayed[i]);
     }
 
     [Fact]
@@ -95,6 +99,7 @@ public class DspTests
 
         var pulse = DSP_Helpers.GetGaussianFilter(64, 1e-12, 50e9);
         Assert.Equal(pulse.Max(), pulse[0], 6);
+        Assert.Equal(1, pulse.Sum(), 6);
     }
 
     [Fact]

@@ -164,12 +164,13 @@ namespace BELMEVEL
                 }
             }
             // The correlation with the reversed reference peaks one sample before the lag, so the
-            // lag is the peak index plus one. The incoming shift is subtracted, so on a repeat call
-            // the returned shift is measured from the already shifted signal. For example, length
-            // 100, peak at 30 and shift 0 give 31, and the signal is rotated left by 31 samples.
-            shift = (maxConvIdx + 1 + patternLen - shift) % patternLen;
+            // lag is the peak index plus one. The signal is rotated left by the lag, and the lag is
+            // added to the incoming shift, so on a repeat call the returned shift still counts from
+            // the original signal. For example, length 100, peak at 30 and shift 0 give 31, and
+            // the signal is rotated left by 31 samples.
+            shift = (shift + maxConvIdx + 1) % patternLen;
             signalToAlign = signalToAlign.Concat(signalToAlign)
-                .Skip(shift)
+                .Skip((maxConvIdx + 1) % patternLen)
                 .Take(patternLen).ToArray();
             return norm;
         }

@@ -994,7 +994,7 @@ namespace BELMEVEL
         }
         /// <summary>
         /// Builds a Gaussian frequency response on a centered frequency grid, moves its peak to
-        /// index 1, and returns the real part of the inverse FFT as the time-domain filter.
+        /// index 0, and returns the real part of the inverse FFT as the time-domain filter.
         /// </summary>
         public static List<double> GetGaussianFilter(int size, double ts, double cutoff)
         {
@@ -1017,9 +1017,9 @@ namespace BELMEVEL
             // size/2.
             var maxIndex = pulse.Select(v => Math.Abs(v)).ToList().FindIndex(v => v == max);
 
-            // The shift is 1 - maxIndex, which is negative here, so the list rotates left by
-            // maxIndex - 1 and the peak lands at index 1, not index 0.
-            CircularShift(1 - maxIndex, ref pulse);
+            // The shift is -maxIndex, so the list rotates left by maxIndex and the zero-frequency
+            // peak lands at index 0.
+            CircularShift(-maxIndex, ref pulse);
             var complexPulse = pulse.Select(v => new Complex(v, 0)).ToArray();
             // The FFT_IFFT.Inverse call works on the array in place, and only the real part is
             // kept.
