@@ -11,9 +11,8 @@ namespace IxvaVia {
         public const int V_PARTITIONS = 350;
 
         /// <summary>
-        /// Replaces grid with a 350x500 count grid, smoothed and then divided by its truncated
-        /// peak. A peak of 7.5 becomes 7.5/7, about 1.07. If every smoothed value is below 1 the
-        /// divisor stays 0, which gives NaN or infinity.
+        /// Replaces grid with a 350x500 count grid, smoothed and then divided by its peak, so the
+        /// peak becomes 1.
         /// </summary>
         public static void getHistogramGrid(ref double[,] grid, List<double> InitialX, List<double> InitialY) {
             var x = InitialX.ToArray();
@@ -64,7 +63,7 @@ namespace IxvaVia {
             double[,] gridFilter;
             gridFilter = new double[V_PARTITIONS, H_PARTITIONS];
 
-            int gridMaxValue = 0;
+            double gridMaxValue = 0;
 
             for (int i = 0; i < V_PARTITIONS; i++) {
                 for (int j = 0; j < H_PARTITIONS; j++) {
@@ -87,7 +86,7 @@ namespace IxvaVia {
                     gridFilter[i, j] = sum / counter;
 
                     if (gridFilter[i, j] > gridMaxValue)
-                        gridMaxValue = (int)(gridFilter[i, j]);
+                        gridMaxValue = gridFilter[i, j];
                 }
             }
 
@@ -112,10 +111,10 @@ namespace IxvaVia {
                                                                                 int xAxisId = 0) {
             Dictionary<double, double> XHist = new Dictionary<double, double>();
 
-            // The clamping treats markerY1 as the lower marker and markerY2 as the upper one.
-            markerY1 = markerY1 < minY ? minY : markerY1;
+            // Both Y markers are clamped to minY..maxY, so they may be given in either order.
+            markerY1 = markerY1 < minY ? minY : markerY1 > maxY ? maxY : markerY1;
 
-            markerY2 = markerY2 > maxY ? maxY : markerY2;
+            markerY2 = markerY2 > maxY ? maxY : markerY2 < minY ? minY : markerY2;
 
             double xRange = (maxX - minX);
             double yRange = (maxY - minY);
@@ -186,9 +185,9 @@ namespace IxvaVia {
                                                                                 int xAxisId = 0) {
             Dictionary<double, double> YHist = new Dictionary<double, double>();
 
-            markerY1 = markerY1 < minY ? minY : markerY1;
+            markerY1 = markerY1 < minY ? minY : markerY1 > maxY ? maxY : markerY1;
 
-            markerY2 = markerY2 > maxY ? maxY : markerY2;
+            markerY2 = markerY2 > maxY ? maxY : markerY2 < minY ? minY : markerY2;
 
             double xRange = (double)(maxX - minX);
             double yRange = (double)(maxY - minY);

@@ -27,7 +27,7 @@ public class GraphDataTests
         Assert.Equal(GenerateHistogram.H_PARTITIONS, grid.GetLength(1));
         var cells = grid.Cast<double>().ToList();
         Assert.DoesNotContain(cells, double.IsNaN);
-        Assert.True(cells.Max() >= 1.0 && cells.Max() < 2.0);
+        Assert.Equal(1.0, cells.Max(), 9);
 
         var xHist = GenerateHistogram.UpdateXHistogram(1000, 1005, 500, 510, 1001, 1002, 400, 600, grid);
         Assert.Equal(100, xHist.Count);
@@ -36,6 +36,14 @@ public class GraphDataTests
         var yHist = GenerateHistogram.UpdateYHistogram(1000, 1005, 500, 510, 1000, 1005, 502, 504, grid);
         Assert.Equal(70, yHist.Count);
         Assert.Equal(502, yHist.Keys.First(), 6);
+
+        // Y markers in reverse order, the first above the range, count up to its top
+        Assert.Equal(xHist.Values, GenerateHistogram.UpdateXHistogram(1000, 1005, 500, 510, 1001, 1002, 600, 400, grid).Values);
+        Assert.Equal(175, GenerateHistogram.UpdateYHistogram(1000, 1005, 500, 510, 1000, 1005, 600, 505, grid).Count);
+
+        // sparse data, every smoothed cell below one: the peak is still one
+        GenerateHistogram.getHistogramGrid(ref grid, new List<double> { 1, 2, 3, 4 }, new List<double> { 5, 9, 6, 8 });
+        Assert.Equal(1.0, grid.Cast<double>().Max(), 9);
     }
 
     [Fact]
