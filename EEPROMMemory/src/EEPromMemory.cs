@@ -228,11 +228,11 @@ namespace EEPROM_Memory
                 ArraySize = (ushort)arrayContent.Length;
             byte[] arrayBytes = BitManipulation.ConvertToBytes(arrayContent);
             
-            // Existing packets for this array are matched by header byte and by the low byte of
-            // the name only, and are taken from the highest address down. That is the same order
+            // Existing packets for this array are matched by header byte and by the 16-bit name,
+            // and are taken from the highest address down. That is the same order
             // in which new chunks are allocated, so chunk k always goes back to the same packet.
             List<KeyValuePair<uint, byte[]>> arrayAddressList = memoryHighAddress
-                .Where(d => (d.Value.First() == PacketHeaderByte && d.Value.ElementAt(1) == arrName))
+                .Where(d => (d.Value.First() == PacketHeaderByte && BitConverter.ToUInt16(d.Value, (int)ArrayContent.NameIndex) == arrName))
                 .OrderByDescending(d => d.Key).ToList();
             
             //Spliting bytes array of size [arrayMaxlength] each
@@ -313,7 +313,7 @@ namespace EEPROM_Memory
                 List<T> tempArrayValues = new List<T>();
                 
                 List<KeyValuePair<uint, byte[]>> arrayAddressList = memoryHighAddress
-                    .Where(d => (d.Value.First() == PacketHeaderByte && d.Value.ElementAt(1) == ArrayName))
+                    .Where(d => (d.Value.First() == PacketHeaderByte && BitConverter.ToUInt16(d.Value, (int)ArrayContent.NameIndex) == ArrayName))
                     .OrderByDescending(d => d.Key).ToList();
 
                
@@ -411,6 +411,7 @@ namespace EEPROM_Memory
                 // Writes the header plus all used slots. For 3 variables of 4 bytes each that is 3
                 // + 3 * 5 = 18 bytes.
                 bool isSetSingleDataSuccessful = SetCalibration(variableGroupAddress.Key, memoryHighAddress[variableGroupAddress.Key], (int)SingleContent.NameStartingAddress + NumberOfVariables * (dataTypeSize + 1));
+                if (isSetSingleDataSuccessful == true) UpdateCalibrationDate();
 
                 return isSetSingleDataSuccessful;
             }
@@ -654,9 +655,10 @@ namespace EEPROM_Memory
                         // the EEPROM scan.
                         SaveCalibrationToFile(path);
                     }
+                    // When both the file and the EEPROM read fail, the flag stays unset, so the
+                    // next call tries again.
+                    else return false;
                 }
-                // The flag is set even when both the file and the EEPROM read fail, so later calls
-                // go on with an empty cache instead of retrying.
                 EEPromInitialized = true;
             }
 
@@ -853,9 +855,9 @@ namespace EEPROM_Memory
                uint[] highAddress = validation.Keys.Where(d => d > 0x10000).ToArray();
 
 
-                // Access is confirmed only if every changed byte lies in [limit, limit + 128] for
-                // both test packets.
-                if (validation != null && validation.Count != 0 && (lowAddressLimit <= lowAddress.Min())
+                // Access is confirmed only if both test packets changed bytes and every changed
+                // byte lies in [limit, limit + 128] for both.
+                if (validation != null && validation.Count != 0 && lowAddress.Length != 0 && highAddress.Length != 0 && (lowAddressLimit <= lowAddress.Min())
                         && lowAddress.Max() <= lowAddressLimit + PACKET_SIZE
                         && ((highAddressLimit <= highAddress.Min())
                         && !(highAddress.Max() > highAddressLimit + PACKET_SIZE)))

@@ -10,7 +10,8 @@ public class EEPromDSOTests : IDisposable
     // A 128 KiB EEPROM in memory, handed in through the two delegates as the library's caller does.
     // With Wraps set it reaches only 64 KiB and wraps the higher addresses, as an old firmware does.
     readonly byte[] memory = Enumerable.Repeat((byte)0xFF, 0x20000).ToArray();
-    bool Wraps;
+    bool Wraps, Unreadable;
+    uint Unwritable = uint.MaxValue;
     readonly string folder = Path.Combine(Path.GetTempPath(), "eeprom-tests-" + Guid.NewGuid().ToString("N"));
 
     public EEPromDSOTests()
@@ -28,12 +29,12 @@ public class EEPromDSOTests : IDisposable
     bool Read(uint address, ref byte[] values, int size)
     {
         Array.Copy(memory, Wraps ? address & 0xFFFF : address, values, 0, size);
-        return true;
+        return !Unreadable;
     }
 
     bool Write(uint address, byte[] values, int size, int start)
     {
-        if (address + start + size > memory.Length || start + size > values.Length) return false;
+        if (address + start + size > memory.Length || start + size > values.Length || address == Unwritable) return false;
         Array.Copy(values, start, memory, (Wraps ? address & 0xFFFF : address) + start, size);
         return true;
     }
@@ -58,6 +59,25 @@ public class EEPromDSOTests : IDisposable
         Assert.Equal(new[] { 3, -7, 11 }, ints);
         Assert.Equal(table, doubles);
         Assert.False(NewDso().GetArray(CalibrationArrays.ElectricalAC_A, ref doubles));
+
+        // names are 16 bits: 300 and 44 share a low byte and are two tables
+        Assert.True(eeprom.SetArray((CalibrationArrays)300, new[] { 300 }));
+        Assert.True(eeprom.SetArray((CalibrationArrays)44, new[] { 44 }));
+        Assert.True(NewDso().GetArray((CalibrationArrays)300, ref ints));
+        Assert.Equal(new[] { 300 }, ints);
+    }
+
+    [Fact]
+    public void NothingIsStoredUntilTheDeviceCanBeRead()
+    {
+        EEPromDSO eeprom = NewDso();
+        Unreadable = true;
+        Assert.False(eeprom.SetArray(CalibrationArrays.Optical_850_Tf, new[] { 1 }));
+        Unreadable = false;
+        Assert.True(eeprom.SetArray(CalibrationArrays.Optical_850_Tf, new[] { 2 }));
+        var values = new List<int>();
+        Assert.True(NewDso().GetArray(CalibrationArrays.Optical_850_Tf, ref values));
+        Assert.Equal(new[] { 2 }, values);
     }
 
     [Fact]
@@ -107,6 +127,18 @@ public class EEPromDSOTests : IDisposable
         lines[3] = "#Date = 2001-01-01 00:00:00 0";
         File.WriteAllLines("calibration.txt", lines);
         Assert.False(NewDso().LoadCalibrationFromFile("calibration.txt"));
+
+        // a setting changed after the file was saved dates the device, so the file is refused
+        eeprom = NewDso("settings.txt");
+        eeprom.SetSingleValue_LastUsedSettings(LastUsedSettings.LineRate, 10);
+        lines = File.ReadAllLines("settings.txt");
+        lines[3] = "#Date = 2001-01-01 00:00:00 0";
+        File.WriteAllLines("settings.txt", lines);
+        new byte[] { 0xD1, 0x07, 1, 1, 0, 0, 0, 0 }.CopyTo(memory, 0x1FF8A);
+        eeprom.SetSingleValue_LastUsedSettings(LastUsedSettings.LineRate, 25);
+        double lineRate = 0;
+        Assert.True(NewDso("settings.txt").GetSingleValue_LastUsedSettings(LastUsedSettings.LineRate, ref lineRate));
+        Assert.Equal(25, lineRate);
     }
 
     [Fact]
@@ -121,6 +153,13 @@ public class EEPromDSOTests : IDisposable
         Assert.Equal(42, memory[0x1FF08]);
         Assert.True(eeprom.ValidateEEPromAccess());
         Assert.Equal(0xFF, memory[0x18000]);
+
+        // a test area the device does not write fails the check, now and on the next call
+        Unwritable = 0x18000;
+        eeprom = NewDso();
+        Assert.False(eeprom.ValidateEEPromAccess());
+        Assert.False(eeprom.ValidateEEPromAccess());
+        Unwritable = uint.MaxValue;
 
         Wraps = true;
         Assert.Throws<Exception>(() => NewDso().CheckEEPromAccessValidity());
