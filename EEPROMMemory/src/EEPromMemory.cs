@@ -815,11 +815,11 @@ namespace EEPROM_Memory
                 for (int j = 0; j < packet.Length; j++)
                 { packet[j] = DefaultValue;}
 
-                bool isValidRange = false;
-                // The result reflects only the last write in the range, and it is false when
+                bool isValidRange = finishingAddress >= startingAddress;
+                // The result is false when any write in the range fails, and when
                 // finishingAddress is below startingAddress.
                 for (uint address = startingAddress; address <= finishingAddress; address += PACKET_SIZE)
-                { isValidRange = SetCalibration(address, packet, PACKET_SIZE, 0); }
+                { isValidRange &= SetCalibration(address, packet, PACKET_SIZE, 0); }
 
                 return isValidRange;
         }

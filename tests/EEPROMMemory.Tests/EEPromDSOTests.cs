@@ -159,6 +159,7 @@ public class EEPromDSOTests : IDisposable
         eeprom = NewDso();
         Assert.False(eeprom.ValidateEEPromAccess());
         Assert.False(eeprom.ValidateEEPromAccess());
+        Assert.False(eeprom.ResetEEPROM(0x18000, 0x18080, 0));
         Unwritable = uint.MaxValue;
 
         Wraps = true;
