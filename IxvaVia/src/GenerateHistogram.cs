@@ -112,9 +112,9 @@ namespace IxvaVia {
             Dictionary<double, double> XHist = new Dictionary<double, double>();
 
             // Both Y markers are clamped to minY..maxY, so they may be given in either order.
-            markerY1 = markerY1 < minY ? minY : markerY1 > maxY ? maxY : markerY1;
+            markerY1 = Math.Min(Math.Max(markerY1, minY), maxY);
 
-            markerY2 = markerY2 > maxY ? maxY : markerY2 < minY ? minY : markerY2;
+            markerY2 = Math.Min(Math.Max(markerY2, minY), maxY);
 
             double xRange = (maxX - minX);
             double yRange = (maxY - minY);
@@ -185,9 +185,9 @@ namespace IxvaVia {
                                                                                 int xAxisId = 0) {
             Dictionary<double, double> YHist = new Dictionary<double, double>();
 
-            markerY1 = markerY1 < minY ? minY : markerY1 > maxY ? maxY : markerY1;
+            markerY1 = Math.Min(Math.Max(markerY1, minY), maxY);
 
-            markerY2 = markerY2 > maxY ? maxY : markerY2 < minY ? minY : markerY2;
+            markerY2 = Math.Min(Math.Max(markerY2, minY), maxY);
 
             double xRange = (double)(maxX - minX);
             double yRange = (double)(maxY - minY);
