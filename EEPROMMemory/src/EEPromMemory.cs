@@ -857,7 +857,7 @@ namespace EEPROM_Memory
 
                 // Access is confirmed only if both test packets changed bytes and every changed
                 // byte lies in [limit, limit + 128] for both.
-                if (validation != null && validation.Count != 0 && lowAddress.Length != 0 && highAddress.Length != 0 && (lowAddressLimit <= lowAddress.Min())
+                if (validation != null && lowAddress.Length != 0 && highAddress.Length != 0 && (lowAddressLimit <= lowAddress.Min())
                         && lowAddress.Max() <= lowAddressLimit + PACKET_SIZE
                         && ((highAddressLimit <= highAddress.Min())
                         && !(highAddress.Max() > highAddressLimit + PACKET_SIZE)))
